@@ -1,0 +1,107 @@
+Imports System.Data
+Imports System.IO
+Module modDatabaseConnection
+
+    Public cn = New OleDb.OleDbConnection
+    Dim conStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & CurrentDatabase & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+
+    ''' <summary>
+    ''' Opens the connection to the database
+    ''' </summary>
+    Public Sub OpenCon()
+        cn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & CurrentDatabase & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+
+        'Open connection
+        Try
+            cn.Open()
+            MsgBox("Opened")
+            CloseCon()
+        Catch ex As Exception
+            LogError(ex)
+            MsgBox("Could not open connection")
+            Throw
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Closes the connection to the database
+    ''' </summary>
+    Public Sub CloseCon()
+        'Close connection
+        Try
+            cn.Close()
+            MsgBox("closed")
+        Catch ex As Exception
+            LogError(ex)
+            MsgBox("Could not close connection")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Used for Insert, Update or Delete Queries
+    ''' </summary>
+    Public Sub ExecuteNonResultQuery(ByVal query As String)
+
+        'Create an OLEDB connection
+        Dim localCon As New OleDb.OleDbConnection
+
+        'set the connection string of the connection 
+        localCon.ConnectionString = conStr
+
+        'create a data adapter
+        Dim da As New OleDb.OleDbDataAdapter(query, localCon)
+
+        'create a data table
+        Dim dt As New DataTable
+
+        Try
+            localCon.Open()
+            da.FillSchema(dt, SchemaType.Source)
+            da.Fill(dt)
+            da.Dispose()
+            localCon.Close()
+        Catch ex As Exception
+            LogError(ex, query)
+            ShowError("An ERROR has occured. Please check the log file for details.")
+            Throw ex
+        End Try
+
+    End Sub
+
+    Public Function ExecuteResultQuery(ByVal query As String) As DataTable
+
+        'Create an OLEDB connection
+        Dim localCon As New OleDb.OleDbConnection
+
+        'set the connection string of the connection 
+        localCon.ConnectionString = conStr
+
+        'create a data adapter
+        Dim da As New OleDb.OleDbDataAdapter(query, localCon)
+
+        'create a data table
+        Dim dt As New DataTable
+
+        Try
+            localCon.Open()
+            da.FillSchema(dt, SchemaType.Source)
+            da.Fill(dt)
+            da.Dispose()
+            localCon.Close()
+        Catch ex As Exception
+            LogError(ex, query)
+            ShowError("An ERROR has occured. Please check the log file for details.")
+            Throw ex
+        End Try
+
+        Return dt
+
+    End Function
+
+    Public Function safesql(ByVal str As String) As String
+
+        str = str.Replace("'", "''")
+        Return str
+
+    End Function
+End Module
