@@ -3,7 +3,9 @@ Imports System.IO
 Module modDatabaseConnection
 
     Public cn = New OleDb.OleDbConnection
-    Dim conStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & CurrentDatabase & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+    Function conStr() As String
+        Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & CurrentDatabase & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+    End Function
 
     ''' <summary>
     ''' Opens the connection to the database
@@ -40,7 +42,7 @@ Module modDatabaseConnection
     ''' <summary>
     ''' Used for Insert, Update or Delete Queries
     ''' </summary>
-    Public Sub ExecuteNonResultQuery(ByVal query As String)
+    Public Sub ExecuteNonResultQuery(ByVal query As String, ByVal ParamArray values() As Object)
 
         'Create an OLEDB connection
         Dim localCon As New OleDb.OleDbConnection
@@ -50,6 +52,9 @@ Module modDatabaseConnection
 
         'create a data adapter
         Dim da As New OleDb.OleDbDataAdapter(query, localCon)
+        For Each value As Object In values
+            da.SelectCommand.Parameters.AddWithValue("?", value)
+        Next
 
         'create a data table
         Dim dt As New DataTable
@@ -68,7 +73,7 @@ Module modDatabaseConnection
 
     End Sub
 
-    Public Function ExecuteResultQuery(ByVal query As String) As DataTable
+    Public Function ExecuteResultQuery(ByVal query As String, ByVal ParamArray values() As Object) As DataTable
 
         'Create an OLEDB connection
         Dim localCon As New OleDb.OleDbConnection
@@ -78,6 +83,9 @@ Module modDatabaseConnection
 
         'create a data adapter
         Dim da As New OleDb.OleDbDataAdapter(query, localCon)
+        For Each value As Object In values
+            da.SelectCommand.Parameters.AddWithValue("?", value)
+        Next
 
         'create a data table
         Dim dt As New DataTable
