@@ -26,7 +26,7 @@ Public Class frmDatabase
         CurrentDatabase = path
         Try
             For Each statement As String In System.IO.File.ReadAllText(Application.StartupPath & "\Schema.sql").Split(";"c)
-                If Trim(statement) <> "" Then ExecuteNonResultQuery(statement)
+                If statement.Trim() <> "" Then ExecuteNonResultQuery(statement)
             Next
         Catch ex As Exception
             ' A database that could not be built is removed, so it is never listed.

@@ -1,0 +1,105 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub NewDatabaseReachesSiteListWithTheCollege()
+        InProgram(
+            Sub()
+                Forms.frmSelectDatabase.Show()
+                Forms.frmSelectDatabase.chkNew.Checked = True
+                Forms.frmSelectDatabase.cmdContinue.PerformClick()
+                Forms.frmDatabase.txtName.Text = "Survey A"
+                Forms.frmDatabase.cmdCreate.PerformClick()
+                Assert.True(IO.File.Exists(DatabasePath & "\Survey A.mdb"))
+                Assert.Equal(0, OpenForm(Of frmSelectCollege)().lstColleges.Items.Count)
+                OpenForm(Of frmSelectCollege)().cmdAddCollege.PerformClick()
+                OpenForm(Of frmAddCollege)().txtCollegeEMIS.Text = "4711"
+                OpenForm(Of frmAddCollege)().txtCollegeName.Text = "Karoo College"
+                OpenForm(Of frmAddCollege)().cmdContinue.PerformClick()
+                Assert.Contains("Karoo College", OpenForm(Of frmSiteMenu)().Text)
+                Assert.Contains("4711", OpenForm(Of frmSiteMenu)().Text)
+                Assert.Empty(Messages)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewDatabaseNameMustBeGivenAndNew()
+        InProgram(
+            Sub()
+                SurveyDatabase("Taken", 1, "Any College")
+                Forms.frmDatabase.Show()
+                Forms.frmDatabase.cmdCreate.PerformClick()
+                Forms.frmDatabase.txtName.Text = "Taken"
+                Forms.frmDatabase.cmdCreate.PerformClick()
+                Assert.Equal({"Please enter a name for the new database.", "A database with this name already exists. Please enter another name."}, Messages)
+                Assert.Equal({"Taken.mdb"}, IO.Directory.GetFiles(DatabasePath).Select(Function(f) IO.Path.GetFileName(f)))
+                Assert.Equal("", CurrentDatabase)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChosenCollegeOpensSiteListAndIsFoundAtTheNextStart()
+        InProgram(
+            Sub()
+                Dim path As String = SurveyDatabase("Listed", 1, "Other College")
+                CurrentDatabase = path
+                ExecuteNonResultQuery("insert into lst_colleges(CollegeEmisNumber, Collegename)VALUES(?, ?)", 900, "Boland College")
+                ExecuteNonResultQuery("delete from tbl_GeneralCollegeInformation")
+                Forms.frmSelectCollege.Show()
+                Forms.frmSelectCollege.lstColleges.SelectedIndex = 0
+                Forms.frmSelectCollege.cmdContinue.PerformClick()
+                Assert.Contains("Boland College", OpenForm(Of frmSiteMenu)().Text)
+                Dim college As DataTable = ExecuteResultQuery("SELECT * FROM tbl_GeneralCollegeInformation WHERE [campusnumber] = 0")
+                Assert.Equal(900, CInt(college.Rows(0)("CollegeEmisNumber")))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExistingDatabaseIsListedAndOpensTheSiteList()
+        InProgram(
+            Sub()
+                SurveyDatabase("Survey B", 5150, "Highveld College")
+                Forms.frmSelectDatabase.Show()
+                Assert.Equal({"Survey B"}, Forms.frmSelectDatabase.lstFiles.Items.Cast(Of String)())
+                Forms.frmSelectDatabase.chkExisting.Checked = True
+                Forms.frmSelectDatabase.lstFiles.SelectedIndex = 0
+                Forms.frmSelectDatabase.cmdContinue.PerformClick()
+                Assert.Contains("Highveld College", OpenForm(Of frmSiteMenu)().Text)
+                Assert.Equal(5150, gCollegeEMIS)
+                Assert.False(Forms.frmSelectDatabase.Visible)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WrongDatabaseIsRefusedAndAGoodChoiceAfterItOpens()
+        InProgram(
+            Sub()
+                SurveyDatabase("Survey C", 77, "Lowveld College")
+                Dim notes As String = DatabasePath & "\notes.txt"
+                IO.File.WriteAllText(notes, "not a survey database")
+                Forms.frmSelectDatabase.Show()
+                Forms.frmSelectDatabase.chkNetwork.Checked = True
+                Forms.frmSelectDatabase.txtPath.Text = notes
+                Forms.frmSelectDatabase.cmdContinue.PerformClick()
+                Assert.Contains("not the correct", Messages.Last())
+                Assert.Null(OpenForm(Of frmSiteMenu)())
+                Forms.frmSelectDatabase.chkExisting.Checked = True
+                Forms.frmSelectDatabase.lstFiles.SelectedIndex = 0
+                Forms.frmSelectDatabase.cmdContinue.PerformClick()
+                Assert.Contains("Lowveld College", OpenForm(Of frmSiteMenu)().Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CollegeWithAnEmptyFieldIsRefused()
+        InProgram(
+            Sub()
+                CurrentDatabase = SurveyDatabase("Survey D", 1, "First College")
+                Forms.frmAddCollege.Show()
+                Forms.frmAddCollege.txtCollegeEMIS.Text = "321"
+                Forms.frmAddCollege.cmdContinue.PerformClick()
+                Assert.Contains("You must enter both", Messages.Single())
+                Assert.True(Forms.frmAddCollege.Visible)
+                Assert.Equal(1, ExecuteResultQuery("select * from lst_colleges").Rows.Count)
+            End Sub)
+    End Sub
+End Class
