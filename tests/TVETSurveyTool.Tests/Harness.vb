@@ -82,4 +82,17 @@ Public Module Harness
         CurrentDatabase = ""
         Return path
     End Function
+
+    ''' <summary>
+    ''' A database with a college and one site, Main Campus (number 7, GP), chosen as the site list
+    ''' chooses it before Enter Data for a Site.
+    ''' </summary>
+    Public Sub ChosenSite()
+        CurrentDatabase = SurveyDatabase("Survey", 100, "Test College")
+        ExecuteNonResultQuery("insert into tbl_GeneralCollegeInformation (COllegename, CollegeEmisNumber, CampusName, Province, campusnumber, surveyyear, ProvinceCD) values (?, ?, ?, ?, ?, ?, ?)", "Test College", 100, "Main Campus", "GP", 7, gYear, 7)
+        gCollegeEMIS = 100
+        gCollegeName = "Test College"
+        gCampusEMIS = 7
+        gCampusName = "Main Campus"
+    End Sub
 End Module
