@@ -10,14 +10,15 @@
 '   size <cols> <rows>                   MaxCols and MaxRows
 '   label <col> <row> <text>             static text to the end of the line; the cell is locked
 '   span <col> <row> <cols> <rows>       joined cells, as AddCellSpan (a span drops any it overlaps)
-'   width <col> <width>                  column width in characters, as set_ColWidth: 7 pixels each
-'                                        (default 9)
-'   height <row> <height>                row height in points, as RowHeight (default 12.75 = 17 pixels)
+'   width <col> <width>                  column width in characters, as set_ColWidth (default 9)
+'   height <row> <height>                row height in points, as RowHeight (default 12.75)
 '   lock <cols> <rows>                   locked cells
 '   int <cols> <rows>                    whole-number cells (only digits and a leading minus are typed)
 '   check <cols> <rows>                  check boxes: Value "1" or "0"
 '   combo <cols> <rows> <item>|<item>    combo boxes: Value is the chosen item's index, "" for none
-' Every other cell is a plain unlocked text cell. Text is centred vertically and left-aligned (whole
+' A character is 7 pixels and a point 4/3 pixel at the forms' designed font (AutoScaleDimensions
+' 6 x 13), both scaled as the form scales itself to its font (a 632-pixel grid holds 87 characters
+' and a scroll bar). Every other cell is a plain unlocked text cell. Text is centred vertically and left-aligned (whole
 ' numbers right-aligned); it wraps only in a cell (or span) at least two lines high, otherwise it is
 ' cut at the cell's edge. Locked cells are grey. Enter moves to the next unlocked cell, Tab leaves
 ' the grid. PrintSheet writes each page, A4 at 96 dpi, as Print\<form>_<grid>_<page>.png beside
@@ -122,7 +123,7 @@ Namespace AxFPSpread
         Private spans As New List(Of Rectangle)
         Private ReadOnly widths As New Dictionary(Of Integer, Double)
         Private mCols As Integer = 20, mRows As Integer = 100, actCol As Integer = 1, actRow As Integer = 1
-        Private edAt As Point, edOld As String, opening, closing As Boolean
+        Private edAt As Point, edOld As String, opening, closing As Boolean, kx As Double = 1, ky As Double = 1
         Private Shared ReadOnly Blank As New Cell, TickPen As New Pen(Color.Black, 2), FocusPen As New Pen(SystemColors.Highlight, 2)
 
         Public Sub New()
@@ -297,6 +298,11 @@ Namespace AxFPSpread
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
             Dim f = FindForm(), sheet As String = Nothing
             If f Is Nothing Then Return
+            If f.AutoScaleDimensions.Width > 0 Then
+                kx = f.CurrentAutoScaleDimensions.Width / f.AutoScaleDimensions.Width
+                ky = f.CurrentAutoScaleDimensions.Height / f.AutoScaleDimensions.Height
+                Relayout()
+            End If
             Try
                 sheet = New System.ComponentModel.ComponentResourceManager(f.GetType()).GetString(Name & ".Sheet")
             Catch ex As Resources.MissingManifestResourceException
@@ -365,12 +371,13 @@ Namespace AxFPSpread
             Return If(x.HAlign >= 0, x.HAlign, If(x.Kind = "int", 1, If(x.Kind = "check", 2, 0)))
         End Function
 
+        ''' <summary>Column widths and row heights in pixels, scaled as the form scales itself to its font.</summary>
         Private Function ColPx(ByVal c As Integer) As Integer
-            Return Math.Max(5, CInt(If(widths.ContainsKey(c), widths(c), 9.0) * 7))
+            Return Math.Max(5, CInt(If(widths.ContainsKey(c), widths(c), 9.0) * 7 * kx))
         End Function
 
         Private Function RowPx(ByVal r As Integer) As Integer
-            Return Math.Max(3, CInt(RowHeight(r) * 4 / 3))
+            Return Math.Max(3, CInt(RowHeight(r) * 4 / 3 * ky))
         End Function
 
         ''' <summary>Pixels from column (or row) a to b, negative when b lies before a.</summary>
