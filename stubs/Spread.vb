@@ -127,6 +127,7 @@ Namespace AxFPSpread
         Private Shared ReadOnly Blank As New Cell, TickPen As New Pen(Color.Black, 2), FocusPen As New Pen(SystemColors.Highlight, 2)
 
         Public Sub New()
+            Font = New Font("Microsoft Sans Serif", 8.25F)
             dgv.Dock = DockStyle.Fill
             dgv.ReadOnly = True
             dgv.AllowUserToAddRows = False
@@ -416,7 +417,7 @@ Namespace AxFPSpread
             dgv.ColumnCount = mCols
             If mCols > 0 Then dgv.RowCount = mRows
             For c = 1 To mCols : dgv.Columns(c - 1).Width = ColPx(c) : Next
-            For r = 1 To mRows : dgv.Rows(r - 1).Height = RowPx(r) : Next
+            For r = 1 To dgv.RowCount : dgv.Rows(r - 1).Height = RowPx(r) : Next
             dgv.Invalidate()
         End Sub
 
