@@ -95,4 +95,55 @@ Public Module Harness
         gCampusEMIS = 7
         gCampusName = "Main Campus"
     End Sub
+
+    ''' <summary>
+    ''' The grid's user: keys and clicks reach the grid as they do from the keyboard and mouse.
+    ''' TypeInto goes to the cell, types the text (an empty text presses Delete) and presses Enter.
+    ''' </summary>
+    Public Sub TypeInto(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer, ByVal text As String)
+        MoveTo(grid, col, row)
+        If text = "" Then
+            Press(grid, Keys.Delete)
+            Return
+        End If
+        Raise(Cells(grid), "OnKeyPress", New KeyPressEventArgs(text(0)))
+        grid.Controls.OfType(Of TextBox)().Single().Text = text
+        Press(grid, Keys.Enter)
+    End Sub
+
+    ''' <summary>A click on the cell: it ticks or unticks a check box.</summary>
+    Public Sub ClickCell(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer)
+        MoveTo(grid, col, row)
+        Raise(Cells(grid), "OnCellMouseClick", New DataGridViewCellMouseEventArgs(col - 1, row - 1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+    End Sub
+
+    ''' <summary>Opens the combo box of the cell (F4) and clicks its item.</summary>
+    Public Sub Choose(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer, ByVal item As String)
+        MoveTo(grid, col, row)
+        Press(grid, Keys.F4)
+        Dim list As ContextMenuStrip = CType(grid.GetType().GetField("menu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid), ContextMenuStrip)
+        list.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = item).PerformClick()
+        list.Close()
+    End Sub
+
+    Public Sub Press(ByVal grid As AxFPSpread.AxvaSpread, ByVal key As Keys)
+        Raise(grid, "ProcessCmdKey", New Message(), key)
+    End Sub
+
+    Private Sub MoveTo(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer)
+        grid.Focus()
+        ' Set twice: moving along the current row can land on the anchor of a joined cell.
+        grid.ActiveCol = col
+        grid.ActiveRow = row
+        grid.ActiveCol = col
+    End Sub
+
+    Private Function Cells(ByVal grid As AxFPSpread.AxvaSpread) As DataGridView
+        Return grid.Controls.OfType(Of DataGridView)().Single()
+    End Function
+
+    Private Sub Raise(ByVal target As Control, ByVal method As String, ByVal ParamArray args() As Object)
+        Dim handler As MethodInfo = target.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).First(Function(m) m.Name = method AndAlso m.GetParameters().Length = args.Length)
+        handler.Invoke(target, args)
+    End Sub
 End Module
