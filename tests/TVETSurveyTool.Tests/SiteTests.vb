@@ -31,4 +31,75 @@ Public Class SiteTests
                 Assert.Equal(2, ExecuteResultQuery("select * from tbl_GeneralCollegeInformation where campusnumber <> 0").Rows.Count)
             End Sub)
     End Sub
+    <Fact>
+    Public Sub RemovedSiteLeavesTheListAndTheDatabase()
+        InProgram(
+            Sub()
+                ChosenSite()
+                ExecuteNonResultQuery("insert into tbl_GeneralCollegeInformation (COllegename, CollegeEmisNumber, CampusName, Province, campusnumber, surveyyear, ProvinceCD) values (?, ?, ?, ?, ?, ?, ?)", "Test College", 100, "Annex", "WC", 8, gYear, 1)
+                ExecuteNonResultQuery("insert into tbl_NumberStaff (CollegeEmisNumber, CampusEmisNumber, Quantity) values (?, ?, ?)", 100, 8, 5)
+                Forms.frmSiteMenu.Show()
+                Forms.frmSiteMenu.txtRow.Text = "1"
+                Answer(DialogResult.Yes)
+                Forms.frmSiteMenu.cmdRemove.PerformClick()
+                Assert.Equal({"1", "7", "Main Campus", ""}, {1, 2, 3, 4}.Select(Function(c) GetSpreadCellValue(Forms.frmSiteMenu.gridSites, c, 4)).Take(3).Concat({GetSpreadCellValue(Forms.frmSiteMenu.gridSites, 3, 5)}))
+                Assert.Equal(0, ExecuteResultQuery("select * from tbl_GeneralCollegeInformation where campusnumber = 8").Rows.Count)
+                Assert.Equal(0, ExecuteResultQuery("select * from tbl_NumberStaff").Rows.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralInformationIsSavedAndShownAgain()
+        InProgram(
+            Sub()
+                ChosenSite()
+                Forms.frmMainMenu.Show()
+                Forms.frmMainMenu.cmdGeneralInformation.PerformClick()
+                Dim page = OpenForm(Of frmGeneralInformation)()
+                TypeInto(page.grid, 8, 17, "12")
+                TypeInto(page.grid, 8, 18, "Main Road")
+                TypeInto(page.grid, 8, 19, "Beaufort West")
+                TypeInto(page.grid, 5, 26, "J Botha")
+                TypeInto(page.grid, 15, 30, "3")
+                TypeInto(page.grid, 6, 41, "22.58")
+                TypeInto(page.grid, 6, 42, "-40")
+                ClickCell(page.grid, 5, 7)
+                ClickCell(page.grid, 11, 5)
+                ClickCell(page.grid, 3, 35)
+                ClickCell(page.grid, 11, 36)
+                Choose(page.grid, 9, 43, "E&T Provider")
+                page.cmdSave.PerformClick()
+                Assert.Equal("Latitude value must be between -35 and -22.", Messages.Single())
+                Assert.Equal(0, ExecuteResultQuery("select * from tbl_SETAAccreditation").Rows.Count)
+
+                TypeInto(page.grid, 6, 42, "-32.35")
+                page.cmdSave.PerformClick()
+                page.cmdMainMenu.PerformClick()
+                OpenForm(Of frmMainMenu)().cmdGeneralInformation.PerformClick()
+                page = OpenForm(Of frmGeneralInformation)()
+                Dim cells = {"8,17", "8,18", "5,26", "15,30", "6,42", "5,7", "11,5", "3,35", "11,36", "5,35", "9,43"}
+                Assert.Equal({"12", "Main Road", "J Botha", "3", "-32.35", "0", "1", "1", "1", "0", "1"},
+                             cells.Select(Function(c) GetSpreadCellValue(page.grid, CInt(c.Split(","c)(0)), CInt(c.Split(","c)(1)))))
+                Assert.Single(Messages)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PrintedPageCarriesTheCollegeHeader()
+        InProgram(
+            Sub()
+                ChosenSite()
+                Forms.frmSiteMenu.Show()
+                Dim page As String = Application.StartupPath & "\Print\frmSiteMenu_gridSites_1.png"
+                Forms.frmSiteMenu.cmdPrintPage.PerformClick()
+                Dim first As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(page)))
+                gCollegeName = "Other College"
+                Forms.frmSiteMenu.cmdPrintPage.PerformClick()
+                Dim second As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(page)))
+                Dim changed = Enumerable.Range(0, first.Height).Where(Function(y) Enumerable.Range(0, first.Width).Any(Function(x) first.GetPixel(x, y) <> second.GetPixel(x, y))).ToList()
+                Assert.NotEmpty(changed)
+                Assert.True(changed.Max() < 60, "only the header line differs")
+                Assert.True(Enumerable.Range(60, 100).Any(Function(y) first.GetPixel(first.Width \ 4, y).GetBrightness() < 0.9), "the sheet is drawn below it")
+            End Sub)
+    End Sub
 End Class
