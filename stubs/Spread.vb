@@ -9,7 +9,7 @@
 ' an inclusive range such as 4-201:
 '   size <cols> <rows>                   MaxCols and MaxRows
 '   label <col> <row> <text>             static text to the end of the line; the cell is locked
-'   span <col> <row> <cols> <rows>       joined cells, as AddCellSpan (a span drops any it overlaps)
+'   span <col> <row> <cols> <rows>       joined cells, as AddCellSpan (one overlapping an earlier span is ignored)
 '   width <col> <width>                  column width in characters, as set_ColWidth (default 9)
 '   height <row> <height>                row height in points, as RowHeight (default 12.75)
 '   lock <cols> <rows>                   locked cells
@@ -267,7 +267,7 @@ Namespace AxFPSpread
 
         Public Sub AddCellSpan(ByVal col As Integer, ByVal row As Integer, ByVal numCols As Integer, ByVal numRows As Integer)
             Dim s As New Rectangle(col, row, Math.Max(1, numCols), Math.Max(1, numRows))
-            spans.RemoveAll(Function(o) o.IntersectsWith(s))
+            If spans.Any(Function(o) o.IntersectsWith(s)) Then Return
             If s.Width > 1 OrElse s.Height > 1 Then spans.Add(s)
             dgv.Invalidate()
         End Sub
