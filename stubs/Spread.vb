@@ -405,7 +405,7 @@ Namespace AxFPSpread
         Private Sub Crop()
             CloseEditor(True)
             For Each k In cells.Keys.Where(Function(p) p.X > mCols OrElse p.Y > mRows).ToList() : cells.Remove(k) : Next
-            spans.RemoveAll(Function(s) s.X > mCols OrElse s.Y > mRows)
+            spans = spans.Select(Function(s) Rectangle.Intersect(s, New Rectangle(1, 1, mCols, mRows))).Where(Function(s) s.Width > 1 OrElse s.Height > 1).ToList()
             For Each k In Heights.Keys.Where(Function(n) n > mRows).ToList() : Heights.Remove(k) : Next
             For Each k In widths.Keys.Where(Function(n) n > mCols).ToList() : widths.Remove(k) : Next
             Relayout()
