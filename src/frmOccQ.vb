@@ -75,9 +75,9 @@ Public Class frmOccQ
         For Each row In rows
 
             grid.SetText(2, rowNumber, row("NQFID"))
-            rowH = grid.RowHeight(rowNumber)
-            ' Titles of 76 to 150 characters get double height and longer ones triple; a
-            ' 100-character title doubles the row.
+            rowH = grid.RowHeight(0)
+            ' Titles of 76 to 150 characters get twice the sheet's plain row height (row 0's,
+            ' which nothing resizes) and longer ones three times, so a reload keeps the height.
             If row("QualificationTitle").ToString.Length > 150 Then
                 grid.RowHeight(rowNumber) = 3 * rowH
             ElseIf row("QualificationTitle").ToString.Length > 75 And row("QualificationTitle").ToString.Length <= 150 Then
@@ -176,7 +176,7 @@ Public Class frmOccQ
             End If
 
             grid.SetText(2, rowNumber, row("NQFID").ToString)
-            rowH = grid.RowHeight(rowNumber)
+            rowH = grid.RowHeight(0)
             If row("QualificationTitle").ToString.Length > 150 Then
                 grid.RowHeight(rowNumber) = 3 * rowH
             ElseIf row("QualificationTitle").ToString.Length > 75 And row("QualificationTitle").ToString.Length <= 150 Then
