@@ -21,6 +21,17 @@ Public Class frmAddQualification
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' frmOccQ shows the same instance each time and a closed dialog is only hidden, so each
+    ''' showing starts with empty boxes.
+    ''' </summary>
+    Private Sub frmAddQualification_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Visible Then
+            txtNQFID.Clear() : txtTitle.Clear() : txtField.Clear() : txtLevel.Clear()
+            ActiveControl = txtNQFID
+        End If
+    End Sub
+
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
