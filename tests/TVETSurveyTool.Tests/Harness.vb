@@ -66,6 +66,21 @@ Public Module Harness
     End Function
 
     ''' <summary>
+    ''' Acts on the form of type T once it is shown: on a dialog, while ShowDialog holds the test
+    ''' until the dialog closes.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim wait As New Timer With {.Interval = 20}
+        AddHandler wait.Tick,
+            Sub()
+                If OpenForm(Of T)() Is Nothing Then Return
+                wait.Stop()
+                act(OpenForm(Of T)())
+            End Sub
+        wait.Start()
+    End Sub
+
+    ''' <summary>
     ''' A survey database made as frmDatabase makes it, holding one college as frmAddCollege
     ''' writes it.
     ''' </summary>
