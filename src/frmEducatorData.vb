@@ -107,9 +107,8 @@ Public Class frmEducatorData
             Exit Sub
         End If
 
-        ' The insert takes IDNumber from the group box caption, while the lookup and the update
-        ' use gEducatorID.
-        sID = EducatorDetails.Text
+        ' The insert takes IDNumber from gEducatorID, as the lookup and the update do.
+        sID = gEducatorID
 
         grid.Col = 12
         grid.Row = 6
