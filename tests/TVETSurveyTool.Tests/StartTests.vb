@@ -102,4 +102,17 @@ Public Class StartTests
                 Assert.Equal(1, ExecuteResultQuery("select * from lst_colleges").Rows.Count)
             End Sub)
     End Sub
+    <Fact>
+    Public Sub ExitEndsTheProgram()
+        InProgram(
+            Sub()
+                ChosenSite()
+                Forms.frmSelectDatabase.Hide()
+                Forms.frmMainMenu.Show()
+                Answer(DialogResult.Yes)
+                Forms.frmMainMenu.cmdExit.PerformClick()
+                Assert.Equal("Are you sure you want to exit the program?", Messages.Single())
+                Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
+            End Sub)
+    End Sub
 End Class
