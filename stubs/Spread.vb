@@ -16,6 +16,9 @@
 '   int <cols> <rows>                    whole-number cells (only digits and a leading minus are typed)
 '   check <cols> <rows>                  check boxes: Value "1" or "0"
 '   combo <cols> <rows> <item>|<item>    combo boxes: Value is the chosen item's index, "" for none
+'   date <cols> <rows>                   date cells: typed, shown and set as dd/mm/yy; Value is MMDDYYYY
+'                                        ("" when the text is no date, which an edit won't leave)
+' A label in row 0 is its column's heading, shown and printed above the cells.
 ' A character is 7 pixels and a point 4/3 pixel at the forms' designed font (AutoScaleDimensions
 ' 6 x 13), both scaled as the form scales itself to its font (a 632-pixel grid holds 87 characters
 ' and a scroll bar). Every other cell is a plain unlocked text cell. Text is centred vertically and left-aligned (whole
@@ -97,7 +100,7 @@ Namespace AxFPSpread
         Inherits SpreadBase
         Implements System.ComponentModel.ISupportInitialize
 
-        ''' <summary>A cell's data and state. Kind is "" (text), "int", "check" or "combo".</summary>
+        ''' <summary>A cell's data and state. Kind is "" (text), "int", "check", "combo" or "date".</summary>
         Private Class Cell
             Public Text As String = "", Kind As String = "", Items As String() = {}, Locked, Multi As Boolean
             Public Back As Color = Color.Empty, HAlign As Integer = -1, VAlign As Integer = 1
@@ -242,6 +245,7 @@ Namespace AxFPSpread
             Get
                 Dim x = Peek(Col, Row)
                 If x.Kind = "check" Then Return If(x.Text = "1", "1", "0")
+                If x.Kind = "date" Then Return DateText(x.Text, "MMddyyyy")
                 Return x.Text
             End Get
         End Property
@@ -314,12 +318,18 @@ Namespace AxFPSpread
                 If t.Length = 0 OrElse l.StartsWith("#") Then Continue For
                 Dim rest = String.Join(" ", t.Skip(3))
                 Try
+                    If t(0) = "label" AndAlso t(2) = "0" Then
+                        dgv.Columns(CInt(t(1)) - 1).HeaderText = rest
+                        dgv.Columns(CInt(t(1)) - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+                        dgv.ColumnHeadersVisible = True
+                        Continue For
+                    End If
                     Select Case t(0)
                         Case "size" : MaxCols = CInt(t(1)) : MaxRows = CInt(t(2))
                         Case "span" : AddCellSpan(CInt(t(1)), CInt(t(2)), CInt(t(3)), CInt(t(4)))
                         Case "width" : set_ColWidth(CInt(t(1)), Val(t(2)))
                         Case "height" : RowHeight(CInt(t(1))) = Val(t(2))
-                        Case "label", "lock", "int", "check", "combo" : ForCells(t(1), t(2), Sub(x) x.Apply(t(0), rest))
+                        Case "label", "lock", "int", "check", "combo", "date" : ForCells(t(1), t(2), Sub(x) x.Apply(t(0), rest))
                         Case Else : Throw New FormatException("unknown statement")
                     End Select
                 Catch ex As Exception
@@ -458,8 +468,8 @@ Namespace AxFPSpread
 
         ''' <summary>Each cell of a span draws its part of the whole span, clipped to itself.</summary>
         Private Sub dgv_CellPainting(ByVal sender As Object, ByVal e As DataGridViewCellPaintingEventArgs) Handles dgv.CellPainting
-            e.Handled = True
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            e.Handled = True
             Dim c = e.ColumnIndex + 1, r = e.RowIndex + 1, sp = SpanOf(c, r), st = e.Graphics.Save()
             e.Graphics.IntersectClip(e.CellBounds)
             PaintCell(e.Graphics, sp, Place(sp, c, r, e.CellBounds), True)
@@ -473,7 +483,8 @@ Namespace AxFPSpread
         Public Sub PrintSheet()
             Dim land = PrintOrientation = FPSpread.PrintOrientationConstants.PrintOrientationLandscape
             Dim pw = If(land, 1123, 794), ph = If(land, 794, 1123), ml = PrintMarginLeft \ 15, mt = PrintMarginTop \ 15
-            Dim cb = Bands(mCols, pw - 2 * ml, True), rb = Bands(mRows, ph - 2 * mt - 24, False)
+            Dim hh = If(dgv.ColumnHeadersVisible, RowPx(0), 0)
+            Dim cb = Bands(mCols, pw - 2 * ml, True), rb = Bands(mRows, ph - 2 * mt - 24 - hh, False)
             Dim folder = IO.Path.Combine(Application.StartupPath, "Print"), f = FindForm()
             Dim stem = If(f Is Nothing, "", f.Name & "_") & Name & "_", page = 0
             IO.Directory.CreateDirectory(folder)
@@ -485,7 +496,12 @@ Namespace AxFPSpread
                         g.Clear(Color.White)
                         g.DrawString(PrintHeader, hf, Brushes.Black, ml, mt)
                         g.DrawString("Page " & page, Font, Brushes.Black, pw - ml - g.MeasureString("Page " & page, Font).Width, mt)
-                        Dim area As New Rectangle(ml, mt + 24, Dist(cb(i), cb(i + 1), True), Dist(rb(j), rb(j + 1), False))
+                        For c = cb(i) To If(hh > 0, cb(i + 1) - 1, -1)
+                            Dim hr As New Rectangle(ml + Dist(cb(i), c, True), mt + 24, ColPx(c) - 1, hh - 1)
+                            g.FillRectangle(Brushes.Gainsboro, hr)
+                            g.DrawString(dgv.Columns(c - 1).HeaderText, Font, Brushes.Black, hr.X + 2, hr.Y + 2)
+                        Next
+                        Dim area As New Rectangle(ml, mt + 24 + hh, Dist(cb(i), cb(i + 1), True), Dist(rb(j), rb(j + 1), False))
                         Dim done As New HashSet(Of Rectangle)
                         g.SetClip(area)
                         For r = rb(j) To rb(j + 1) - 1
@@ -661,7 +677,7 @@ Namespace AxFPSpread
 
         Private Sub OpenEditor(ByVal typed As String)
             Dim sp = Cur(), x = Peek(sp.X, sp.Y)
-            If ed.Visible OrElse dgv.CurrentCell Is Nothing OrElse x.Locked OrElse Not Inside(sp.X, sp.Y) OrElse (x.Kind <> "" AndAlso x.Kind <> "int") Then Return
+            If ed.Visible OrElse dgv.CurrentCell Is Nothing OrElse x.Locked OrElse Not Inside(sp.X, sp.Y) OrElse (x.Kind <> "" AndAlso x.Kind <> "int" AndAlso x.Kind <> "date") Then Return
             edAt = sp.Location
             edOld = x.Text
             opening = True
@@ -685,6 +701,7 @@ Namespace AxFPSpread
             closing = False
             Dim x = At(edAt.X, edAt.Y)
             If Not keep Then x.Text = edOld
+            If x.Kind = "date" AndAlso x.Text <> "" Then x.Text = If(DateText(x.Text, "dd/MM/yy") = "", edOld, DateText(x.Text, "dd/MM/yy"))
             dgv.Invalidate()
             If x.Text <> edOld Then RaiseEvent Change(Me, New _DSpreadEvents_ChangeEvent(edAt.X, edAt.Y))
         End Sub
@@ -698,10 +715,17 @@ Namespace AxFPSpread
 
         Private Sub ed_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles ed.KeyPress
             Dim ch = e.KeyChar
+            If Peek(edAt.X, edAt.Y).Kind = "date" Then e.Handled = Not Char.IsControl(ch) AndAlso Not Char.IsDigit(ch) AndAlso ch <> "/"c
             If Peek(edAt.X, edAt.Y).Kind = "int" AndAlso Not Char.IsControl(ch) AndAlso Not Char.IsDigit(ch) Then
                 e.Handled = ch <> "-"c OrElse ed.SelectionStart > 0 OrElse ed.Text.Substring(ed.SelectionLength).Contains("-")
             End If
         End Sub
+
+        ''' <summary>A date cell's text (d/m/yy or d/m/yyyy) in the given format, or "" when it is no date.</summary>
+        Private Shared Function DateText(ByVal t As String, ByVal format As String) As String
+            Dim d As Date, inv = Globalization.CultureInfo.InvariantCulture
+            Return If(Date.TryParseExact(t, {"d/M/yy", "d/M/yyyy"}, inv, Globalization.DateTimeStyles.None, d), d.ToString(format, inv), "")
+        End Function
 
         Private Sub ed_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles ed.Leave
             CloseEditor(True, False)
