@@ -13,6 +13,7 @@ Public Module Harness
     Friend InProgramRun As Boolean
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly answers As New Queue(Of DialogResult)
+    Private ReadOnly inputs As New Queue(Of String)
 
     Friend ReadOnly Property Forms As Global.TVETSurveyTool.My.MyProject.MyForms
         Get
@@ -53,7 +54,18 @@ Public Module Harness
         Next
     End Sub
 
+    ''' <summary>Queues what the user types into the next input box (InputBox) before OK.</summary>
+    Public Sub AnswerInput(ByVal ParamArray texts() As String)
+        For Each text As String In texts
+            inputs.Enqueue(text)
+        Next
+    End Sub
+
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType() Is GetType(Form) AndAlso f.Modal AndAlso f.Controls.OfType(Of TextBox)().Any()).ToList()
+            box.Controls.OfType(Of TextBox)().Single().Text = If(inputs.Count > 0, inputs.Dequeue(), "")
+            box.DialogResult = DialogResult.OK
+        Next
         For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
             Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
             box.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.OK)

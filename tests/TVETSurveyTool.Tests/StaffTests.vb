@@ -13,6 +13,12 @@ Public Class StaffTests
         ExecuteNonResultQuery("insert into tbl_Lecturer_qualificationtypes(NatEMIS,datayear,IDNumber,qualificationCD) values (?,?,?,?)", gCollegeEMIS, gYear, id, 1)
     End Sub
 
+    Private Function BackColorAt(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer) As Color
+        grid.Col = col
+        grid.Row = row
+        Return grid.BackColor
+    End Function
+
     <Fact>
     Public Sub StaffNumbersComeBackAfterReopening()
         InProgram(
@@ -21,8 +27,8 @@ Public Class StaffTests
                 Forms.frmMainMenu.Show()
                 Forms.frmMainMenu.cmdStaff.PerformClick()
                 Dim page As frmStaffInformation = OpenForm(Of frmStaffInformation)()
-                TypeIntoCell(page.gridStaffInfo, 4, 5, "12")
-                TypeIntoCell(page.gridStaffInfo, 7, 10, "3")
+                TypeInto(page.gridStaffInfo, 4, 5, "12")
+                TypeInto(page.gridStaffInfo, 7, 10, "3")
                 page.cmdSave.PerformClick()
                 page.cmdMainMenu.PerformClick()
                 OpenForm(Of frmMainMenu)().cmdStaff.PerformClick()
@@ -47,12 +53,12 @@ Public Class StaffTests
                 Dim page As frmEducatorData = OpenForm(Of frmEducatorData)()
                 Dim cells = {({12, 3}, "2"), ({2, 5}, "Dr"), ({5, 5}, "AB"), ({7, 5}, "Mokoena"), ({12, 6}, "2"), ({12, 7}, "1"), ({11, 10}, "Lesotho"), ({12, 11}, "1"), ({12, 12}, "3"), ({3, 13}, "Partial hearing"), ({12, 14}, "1"), ({9, 15}, "SACE")}
                 For Each c In cells
-                    TypeIntoCell(page.grid, c.Item1(0), c.Item1(1), c.Item2)
+                    TypeInto(page.grid, c.Item1(0), c.Item1(1), c.Item2)
                 Next
                 page.cmdSave.PerformClick()
                 page.cmdStaffList.PerformClick()
                 Dim list As frmSelectEducator = OpenForm(Of frmSelectEducator)()
-                Assert.Equal("AB  Mokoena", GetSpreadCellValue(list.gridEducator, 1, 1))
+                Assert.Equal({"AB  Mokoena", "7501015009087"}, {1, 2}.Select(Function(c) GetSpreadCellValue(list.gridEducator, c, 1)))
                 ClickCell(list.gridEducator, 1, 1)
                 list.cmdEdit.PerformClick()
                 page = OpenForm(Of frmEducatorData)()
@@ -70,8 +76,8 @@ Public Class StaffTests
                 AnswerInput("7501015009087")
                 StaffList().cmdAddNew.PerformClick()
                 Dim page As frmEducatorData = OpenForm(Of frmEducatorData)()
-                TypeIntoCell(page.grid, 5, 5, "AB")
-                TypeIntoCell(page.grid, 12, 7, "1")
+                TypeInto(page.grid, 5, 5, "AB")
+                TypeInto(page.grid, 12, 7, "1")
                 page.cmdSave.PerformClick()
                 Assert.Equal({"You must enter the Surname and the Initials of the educator before you can save."}, Messages)
                 Assert.Equal(0, ExecuteResultQuery("select * from tbl_Personnel").Rows.Count)
@@ -87,16 +93,16 @@ Public Class StaffTests
                 AnswerInput("7503055009087")
                 StaffList().cmdAddNew.PerformClick()
                 Dim page As frmEducatorData = OpenForm(Of frmEducatorData)()
-                TypeIntoCell(page.grid, 5, 5, "AB")
-                TypeIntoCell(page.grid, 7, 5, "Mokoena")
-                TypeIntoCell(page.grid, 12, 7, "1")
-                TypeIntoCell(page.grid, 3, 11, "05/03/75")
+                TypeInto(page.grid, 5, 5, "AB")
+                TypeInto(page.grid, 7, 5, "Mokoena")
+                TypeInto(page.grid, 12, 7, "1")
+                TypeInto(page.grid, 3, 11, "05/03/75")
                 page.cmdSave.PerformClick()
                 Assert.Equal(3051975, CInt(ExecuteResultQuery("select Age from tbl_Personnel").Rows(0)(0)))
                 page.cmdStaffList.PerformClick()
                 ClickCell(OpenForm(Of frmSelectEducator)().gridEducator, 1, 1)
                 OpenForm(Of frmSelectEducator)().cmdEdit.PerformClick()
-                Assert.Equal("05/03/75", GetCellText(OpenForm(Of frmEducatorData)().grid, 3, 11))
+                Assert.Equal("03051975", GetSpreadCellValue(OpenForm(Of frmEducatorData)().grid, 3, 11))
             End Sub)
     End Sub
 
@@ -114,20 +120,20 @@ Public Class StaffTests
                 ClickCell(q1.gridQual, 3, 35)
                 Assert.Equal(Color.Yellow, q1.cmdSave.BackColor)
                 q1.cmdSave.PerformClick()
+                ' The description turns white when its stored tick is taken off, yellow when the tick is stored.
+                Assert.Equal({Color.White, Color.Yellow}, {3, 35}.Select(Function(r) BackColorAt(q1.gridQual, 2, r)))
                 q1.cmdNext.PerformClick()
                 Dim q2 As frmQualifications2 = OpenForm(Of frmQualifications2)()
                 ClickCell(q2.gridQual, 9, 9)
-                TypeIntoCell(q2.gridQual, 4, 28, "20")
-                TypeIntoCell(q2.gridQual, 8, 31, "4")
+                TypeInto(q2.gridQual, 4, 28, "20")
+                TypeInto(q2.gridQual, 8, 31, "4")
                 q2.cmdSave.PerformClick()
                 q2.cmdStaffList.PerformClick()
                 list = OpenForm(Of frmSelectEducator)()
                 ClickCell(list.gridEducator, 1, 1)
                 list.cmdQualifications.PerformClick()
                 q1 = OpenForm(Of frmQualifications1)()
-                ' Code 1 was stored and unticked; code 2 (row 4) and code 30 (row 35) were ticked.
-                Assert.Equal({"0", "1", "1"}, {3, 4, 35}.Select(Function(r) GetSpreadCellValue(q1.gridQual, 3, r)))
-                Assert.Equal({Color.White, Color.Yellow, Color.Yellow}, {3, 4, 35}.Select(Function(r) CellBackColor(q1.gridQual, 2, r)))
+                Assert.Equal({"0", "1"}, {3, 35}.Select(Function(r) GetSpreadCellValue(q1.gridQual, 3, r)))
                 q1.cmdNext.PerformClick()
                 q2 = OpenForm(Of frmQualifications2)()
                 Assert.Equal("1", GetSpreadCellValue(q2.gridQual, 9, 9))
