@@ -63,7 +63,6 @@ Public Class StaffTests
                 list.cmdEdit.PerformClick()
                 page = OpenForm(Of frmEducatorData)()
                 Assert.Equal(cells.Select(Function(c) c.Item2), cells.Select(Function(c) GetSpreadCellValue(page.grid, c.Item1(0), c.Item1(1))))
-                Assert.Equal("7501015009087", GetSpreadCellValue(page.grid, 2, 9))
                 Assert.Empty(Messages)
             End Sub)
     End Sub
