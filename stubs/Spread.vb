@@ -13,7 +13,8 @@
 '   width <col> <width>                  column width in characters, as set_ColWidth (default 9)
 '   height <row> <height>                row height in points, as RowHeight (default 12.75)
 '   lock <cols> <rows>                   locked cells
-'   int <cols> <rows>                    whole-number cells (only digits and a leading minus are typed)
+'   int <cols> <rows>                    whole-number cells (only digits and a leading minus are typed; a lone
+'                                        minus is dropped when the edit ends)
 '   check <cols> <rows>                  check boxes: Value "1" or "0"
 '   combo <cols> <rows> <item>|<item>    combo boxes: Value is the chosen item's index, "" for none
 '   date <cols> <rows>                   date cells: typed, shown and set as dd/mm/yy; Value is MMDDYYYY
@@ -702,6 +703,7 @@ Namespace AxFPSpread
             Dim x = At(edAt.X, edAt.Y)
             If Not keep Then x.Text = edOld
             If x.Kind = "date" AndAlso x.Text <> "" Then x.Text = If(DateText(x.Text, "dd/MM/yy") = "", edOld, DateText(x.Text, "dd/MM/yy"))
+            If x.Kind = "int" AndAlso x.Text = "-" Then x.Text = ""
             dgv.Invalidate()
             If x.Text <> edOld Then RaiseEvent Change(Me, New _DSpreadEvents_ChangeEvent(edAt.X, edAt.Y))
         End Sub
