@@ -134,7 +134,9 @@ Public Module Harness
             Return
         End If
         Raise(Cells(grid), "OnKeyPress", New KeyPressEventArgs(text(0)))
-        grid.Controls.OfType(Of TextBox)().Single().Text = text
+        Dim editor As TextBox = grid.Controls.OfType(Of TextBox)().Single()
+        ' A locked cell opens no editor: the user's typing goes nowhere.
+        If editor.Visible Then editor.Text = text
         Press(grid, Keys.Enter)
     End Sub
 
