@@ -13,6 +13,7 @@ Public Module Harness
     Friend InProgramRun As Boolean
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly answers As New Queue(Of DialogResult)
+    Private ReadOnly inputs As New Queue(Of String)
 
     Friend ReadOnly Property Forms As Global.TVETSurveyTool.My.MyProject.MyForms
         Get
@@ -53,7 +54,18 @@ Public Module Harness
         Next
     End Sub
 
+    ''' <summary>Queues what the user types into the next input box (InputBox) before OK.</summary>
+    Public Sub AnswerInput(ByVal ParamArray texts() As String)
+        For Each text As String In texts
+            inputs.Enqueue(text)
+        Next
+    End Sub
+
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType() Is GetType(Form) AndAlso f.Modal AndAlso f.Controls.OfType(Of TextBox)().Any()).ToList()
+            box.Controls.OfType(Of TextBox)().Single().Text = If(inputs.Count > 0, inputs.Dequeue(), "")
+            box.DialogResult = DialogResult.OK
+        Next
         For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
             Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
             box.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.OK)
@@ -64,6 +76,21 @@ Public Module Harness
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().SingleOrDefault(Function(f) f.Visible)
     End Function
+
+    ''' <summary>
+    ''' Acts on the form of type T once it is shown: on a dialog, while ShowDialog holds the test
+    ''' until the dialog closes.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim wait As New Timer With {.Interval = 20}
+        AddHandler wait.Tick,
+            Sub()
+                If OpenForm(Of T)() Is Nothing Then Return
+                wait.Stop()
+                act(OpenForm(Of T)())
+            End Sub
+        wait.Start()
+    End Sub
 
     ''' <summary>
     ''' A survey database made as frmDatabase makes it, holding one college as frmAddCollege
@@ -107,7 +134,9 @@ Public Module Harness
             Return
         End If
         Raise(Cells(grid), "OnKeyPress", New KeyPressEventArgs(text(0)))
-        grid.Controls.OfType(Of TextBox)().Single().Text = text
+        Dim editor As TextBox = grid.Controls.OfType(Of TextBox)().Single()
+        ' A locked cell opens no editor: the user's typing goes nowhere.
+        If editor.Visible Then editor.Text = text
         Press(grid, Keys.Enter)
     End Sub
 
