@@ -34,7 +34,7 @@ Public Class StaffTests
                 OpenForm(Of frmMainMenu)().cmdStaff.PerformClick()
                 page = OpenForm(Of frmStaffInformation)()
                 Assert.Equal({"12", "3"}, {GetSpreadCellValue(page.gridStaffInfo, 4, 5), GetSpreadCellValue(page.gridStaffInfo, 7, 10)})
-                ' (7,10) is labelled staff category 3, female (gender 2), duration 2, appointment nature 2.
+                ' (7,10) is labelled staff category 3, gender 2, duration 2, appointment nature 2.
                 Dim stored As DataRow = ExecuteResultQuery("select * from tbl_NumberStaff where Quantity = 3").Rows(0)
                 Assert.Equal({3, 2, 2, 2}, {"StaffCategoryCD", "GenderCD", "DurationCD", "AppointmentNatureCD"}.Select(Function(c) CInt(stored(c))))
             End Sub)
