@@ -25,9 +25,7 @@ Public Class frmDatabase
         System.IO.File.Create(path).Dispose()
         CurrentDatabase = path
         Try
-            For Each statement As String In System.IO.File.ReadAllText(Application.StartupPath & "\Schema.sql").Split(";"c)
-                If statement.Trim() <> "" Then ExecuteNonResultQuery(statement)
-            Next
+            CreateSurveyTables()
         Catch ex As Exception
             ' A database that could not be built is removed, so it is never listed.
             CurrentDatabase = ""

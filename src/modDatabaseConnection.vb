@@ -106,6 +106,16 @@ Module modDatabaseConnection
 
     End Function
 
+    ''' <summary>
+    ''' Makes the survey tables in CurrentDatabase from the schema script that ships beside the
+    ''' program, one statement at a time.
+    ''' </summary>
+    Public Sub CreateSurveyTables()
+        For Each statement As String In File.ReadAllText(Application.StartupPath & "\Schema.sql").Split(";"c)
+            If statement.Trim() <> "" Then ExecuteNonResultQuery(statement)
+        Next
+    End Sub
+
     Public Function safesql(ByVal str As String) As String
 
         str = str.Replace("'", "''")

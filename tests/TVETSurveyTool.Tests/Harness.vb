@@ -101,9 +101,7 @@ Public Module Harness
         Dim path As String = DatabasePath & "\" & name & ".mdb"
         IO.File.Create(path).Dispose()
         CurrentDatabase = path
-        For Each statement As String In IO.File.ReadAllText(Application.StartupPath & "\Schema.sql").Split(";"c)
-            If statement.Trim() <> "" Then ExecuteNonResultQuery(statement)
-        Next
+        CreateSurveyTables()
         ExecuteNonResultQuery("insert into tbl_GeneralCollegeInformation(CollegeEmisNumber, Collegename)VALUES(?, ?)", collegeEMIS, collegeName)
         ExecuteNonResultQuery("insert into lst_colleges(CollegeEmisNumber, Collegename)VALUES(?, ?)", collegeEMIS, collegeName)
         CurrentDatabase = ""
