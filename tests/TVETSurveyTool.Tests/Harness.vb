@@ -77,6 +77,21 @@ Public Module Harness
         Return Application.OpenForms.OfType(Of T)().SingleOrDefault(Function(f) f.Visible)
     End Function
 
+    ''' <summary>The control of this name on the page on the screen.</summary>
+    Public Function Part(Of T As Control)(ByVal name As String) As T
+        Return CType(OpenForm(Of Form)().Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>A printed page, read from its PNG file beside the program.</summary>
+    Public Function Printed(ByVal page As String) As Bitmap
+        Return New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(Application.StartupPath & "\Print\" & page & ".png")))
+    End Function
+
+    ''' <summary>The rows of pixels in which two prints of one page differ.</summary>
+    Public Function ChangedRows(ByVal first As Bitmap, ByVal second As Bitmap) As List(Of Integer)
+        Return Enumerable.Range(0, first.Height).Where(Function(y) Enumerable.Range(0, first.Width).Any(Function(x) first.GetPixel(x, y) <> second.GetPixel(x, y))).ToList()
+    End Function
+
     ''' <summary>
     ''' Acts on the form of type T once it is shown: on a dialog, while ShowDialog holds the test
     ''' until the dialog closes.

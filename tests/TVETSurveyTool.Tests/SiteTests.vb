@@ -90,13 +90,12 @@ Public Class SiteTests
             Sub()
                 ChosenSite()
                 Forms.frmSiteMenu.Show()
-                Dim page As String = Application.StartupPath & "\Print\frmSiteMenu_gridSites_1.png"
                 Forms.frmSiteMenu.cmdPrintPage.PerformClick()
-                Dim first As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(page)))
+                Dim first As Bitmap = Printed("frmSiteMenu_gridSites_1")
                 gCollegeName = "Other College"
                 Forms.frmSiteMenu.cmdPrintPage.PerformClick()
-                Dim second As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(page)))
-                Dim changed = Enumerable.Range(0, first.Height).Where(Function(y) Enumerable.Range(0, first.Width).Any(Function(x) first.GetPixel(x, y) <> second.GetPixel(x, y))).ToList()
+                Dim second As Bitmap = Printed("frmSiteMenu_gridSites_1")
+                Dim changed As List(Of Integer) = ChangedRows(first, second)
                 Assert.NotEmpty(changed)
                 Assert.True(changed.Max() < 60, "only the header line differs")
                 Assert.True(Enumerable.Range(60, 100).Any(Function(y) first.GetPixel(first.Width \ 4, y).GetBrightness() < 0.9), "the sheet is drawn below it")

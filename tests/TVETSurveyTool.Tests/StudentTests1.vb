@@ -1,10 +1,5 @@
 Public Class StudentTests1
 
-    ''' <summary>A control of the page on the screen, found by its name.</summary>
-    Private Shared Function Part(Of T As Control)(ByVal name As String) As T
-        Return CType(Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Visible).Controls.Find(name, True).Single(), T)
-    End Function
-
     Private Shared Function Stored(ByVal sql As String) As String
         Return String.Join(" ", ExecuteResultQuery(sql).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)))
     End Function

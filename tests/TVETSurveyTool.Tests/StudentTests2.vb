@@ -1,18 +1,5 @@
 Public Class StudentTests2
 
-    ''' <summary>The page on screen; these pages share the names of their grid and buttons.</summary>
-    Private Shared Function Page() As Form
-        Return Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Visible)
-    End Function
-
-    Private Shared Function PageGrid() As AxFPSpread.AxvaSpread
-        Return CType(Page().Controls.Find("grid", True).Single(), AxFPSpread.AxvaSpread)
-    End Function
-
-    Private Shared Sub Click(ByVal button As String)
-        CType(Page().Controls.Find(button, True).Single(), Button).PerformClick()
-    End Sub
-
     <Fact>
     Public Sub CountsTypedFromReport191ToAnnexureAComeBackWhenThePagesOpenAgain()
         ' Each page with the cells typed into it (column, row, count): every level block of
@@ -32,22 +19,22 @@ Public Class StudentTests2
                 Forms.frmMainMenu.Show()
                 Forms.frmMainMenu.cmdReport191N4.PerformClick()
                 For Each p In pages
-                    Assert.Equal(p.Item1, Page().Name)
+                    Assert.Equal(p.Item1, OpenForm(Of Form)().Name)
                     For i As Integer = 0 To p.Item2.GetLength(0) - 1
-                        TypeInto(PageGrid(), p.Item2(i, 0), p.Item2(i, 1), p.Item2(i, 2).ToString())
+                        TypeInto(Part(Of AxFPSpread.AxvaSpread)("grid"), p.Item2(i, 0), p.Item2(i, 1), p.Item2(i, 2).ToString())
                     Next
-                    Click("cmdSave")
-                    If p.Item1 <> "frmAnnexure4" Then Click("cmdNext")
+                    Part(Of Button)("cmdSave").PerformClick()
+                    If p.Item1 <> "frmAnnexure4" Then Part(Of Button)("cmdNext").PerformClick()
                 Next
                 ' Annexure A page 4 is opened again through page 3, then each page with Previous.
-                Click("cmdPrevious")
-                Click("cmdNext")
+                Part(Of Button)("cmdPrevious").PerformClick()
+                Part(Of Button)("cmdNext").PerformClick()
                 For Each p In pages.Reverse()
-                    Assert.Equal(p.Item1, Page().Name)
+                    Assert.Equal(p.Item1, OpenForm(Of Form)().Name)
                     For i As Integer = 0 To p.Item2.GetLength(0) - 1
-                        Assert.Equal(p.Item2(i, 2).ToString(), GetSpreadCellValue(PageGrid(), p.Item2(i, 0), p.Item2(i, 1)))
+                        Assert.Equal(p.Item2(i, 2).ToString(), GetSpreadCellValue(Part(Of AxFPSpread.AxvaSpread)("grid"), p.Item2(i, 0), p.Item2(i, 1)))
                     Next
-                    If p.Item1 <> "frmLearnerInformationn" Then Click("cmdPrevious")
+                    If p.Item1 <> "frmLearnerInformationn" Then Part(Of Button)("cmdPrevious").PerformClick()
                 Next
                 Assert.Empty(Messages)
             End Sub)
@@ -109,20 +96,19 @@ Public Class StudentTests2
                 Forms.frmMainMenu.Show()
                 Forms.frmMainMenu.cmdNSC.PerformClick()
                 Dim page = OpenForm(Of frmStudentEnrolment)()
-                Dim printed As String = Application.StartupPath & "\Print\frmStudentEnrolment_result_1.png"
                 TypeInto(page.grid2, 2, 3, "Welding skills")
                 Choose(page.grid2, 4, 3, "Level 03")
                 Choose(page.grid2, 5, 3, "Engineering")
                 TypeInto(page.grid2, 8, 3, "25")
                 page.cmdPrintPage.PerformClick()
-                Dim before As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(printed)))
+                Dim before As Bitmap = Printed("frmStudentEnrolment_result_1")
                 TypeInto(page.grid2, 3, 3, "Arc welding")
                 page.cmdSave.PerformClick()
                 page.cmdNext.PerformClick()
                 OpenForm(Of frmLearnerInformation3)().cmdPrevious.PerformClick()
                 OpenForm(Of frmStudentEnrolment)().cmdPrintPage.PerformClick()
-                Dim after As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(printed)))
-                Dim changed = Enumerable.Range(0, after.Height).Where(Function(y) Enumerable.Range(0, after.Width).Any(Function(x) before.GetPixel(x, y) <> after.GetPixel(x, y))).ToList()
+                Dim after As Bitmap = Printed("frmStudentEnrolment_result_1")
+                Dim changed As List(Of Integer) = ChangedRows(before, after)
                 Assert.NotEmpty(changed)
                 Assert.True(changed.Max() - changed.Min() < 17, "only the course's line differs")
             End Sub)
