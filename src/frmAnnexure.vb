@@ -193,6 +193,7 @@ Public Class frmAnnexure
     ''' </summary>
     Private Sub frmAnnexure_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -141,6 +141,7 @@ Public Class frmAnnexure2
 
     Private Sub frmAnnexure2_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

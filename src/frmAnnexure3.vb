@@ -118,6 +118,7 @@ Public Class frmAnnexure3
         ' A gStatus of 0 means no page navigation set it before closing, so the whole application
         ' exits.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

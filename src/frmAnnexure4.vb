@@ -112,6 +112,7 @@ Public Class frmAnnexure4
         ' The navigation buttons call setStatus before Close; a close with gStatus 0 ends the
         ' application.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

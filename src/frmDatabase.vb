@@ -42,6 +42,7 @@ Public Class frmDatabase
 
     Private Sub frmDatabase_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -284,6 +284,7 @@ Public Class frmEducatorData
     Private Sub frmEducatorData_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing this form in any other way ends the application.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -418,6 +418,7 @@ Public Class frmGeneralInfo
 
     Private Sub frmGeneralInfo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

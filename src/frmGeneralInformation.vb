@@ -675,6 +675,7 @@ Public Class frmGeneralInformation
     ''' </summary>
     Private Sub frmGeneralInformation_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -169,6 +169,7 @@ NextCol:
 
     Private Sub frmLearnerInformation_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If gStatus = False Then
+            setStatus()
             Application.Exit()
         Else : resetStatus()
         End If

@@ -221,6 +221,7 @@ Public Class frmLearnerInformation2
         ' Closing with gStatus 0 ends the whole application, and the navigation handlers call
         ' setStatus before Close for this check.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -281,6 +281,7 @@ Public Class frmLearnerInformation3
         ' Any close other than through the navigation buttons ends the application while gStatus
         ' is 0.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             Call resetStatus()

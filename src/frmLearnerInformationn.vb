@@ -232,6 +232,7 @@ Public Class frmLearnerInformationn
         ' A gStatus of 0 here ends the whole application, so closing this window without going
         ' through a navigation button ends the program.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

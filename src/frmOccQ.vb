@@ -323,6 +323,7 @@ Public Class frmOccQ
     Private Sub frmOccQ_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' When gStatus is 0 the whole application exits rather than just this form.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

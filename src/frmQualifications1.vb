@@ -148,6 +148,7 @@ Public Class frmQualifications1
 
         ' A close that is not a screen change exits the whole application.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -186,6 +186,7 @@ Public Class frmQualifications2
         ' Closing with gStatus 0 ends the application; navigation sets the status first so that
         ' only the next form stays open.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

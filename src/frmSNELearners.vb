@@ -172,6 +172,7 @@ Public Class frmSNELearners
         ' When gStatus is False at close, the whole application exits instead of returning to
         ' another page.
         If gStatus = False Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -40,6 +40,7 @@ Public Class frmSelectCollege
 
     Private Sub frmSelectCollege_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

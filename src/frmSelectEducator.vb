@@ -223,6 +223,7 @@ Public Class frmSelectEducator
         '-- Action to execute when the form is closing
 
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -284,6 +284,7 @@ Public Class frmSiteMenu
         ' Closing with gStatus at 0 ends the whole application, as the Exit button and the window
         ' close box do.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

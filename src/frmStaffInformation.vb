@@ -248,6 +248,7 @@ Public Class frmStaffInformation
         ' Reaching this with gStatus 0 means no navigation button started the close, so the
         ' application ends.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -213,6 +213,7 @@ Public Class frmStudenRegistration3
     Private Sub frmStudenRegistration3_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

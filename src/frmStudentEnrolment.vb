@@ -387,6 +387,7 @@ Public Class frmStudentEnrolment
     ''' </summary>
     Private Sub frmStudentEnrolment_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -141,6 +141,7 @@ Public Class frmStudentReg
         ' A close with gStatus 0 ends the whole application; otherwise the status is reset for the
         ' next form.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -151,7 +151,7 @@ Public Class frmStudentRegistration
     End Sub
 
     Private Sub frmStudentRegistration_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If gStatus = 0 Then Application.Exit() Else resetStatus()
+        If gStatus = 0 Then setStatus() : Application.Exit() Else resetStatus()
     End Sub
 
     Private Sub grid_EditChange(ByVal sender As System.Object, ByVal e As AxFPSpread._DSpreadEvents_EditChangeEvent) Handles grid.EditChange

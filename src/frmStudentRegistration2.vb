@@ -168,6 +168,7 @@ Public Class frmStudentRegistration2
     Private Sub frmStudentRegistration2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' A close that did not come through navigation ends the whole application.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -337,6 +337,7 @@ Public Class frmStudentRegistration4
     ''' </summary>
     Private Sub frmStudentRegistration4_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
         Else
             resetStatus()

@@ -409,6 +409,7 @@ Public Class frmStudentTotals
         ' With gStatus 0, closing this window ends the program. Otherwise the status is reset for
         ' the page being opened.
         If gStatus = 0 Then
+            setStatus()
             Application.Exit()
 
         Else

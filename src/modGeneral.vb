@@ -121,8 +121,9 @@ Module modGeneral
 
     Sub ExitApplication()
         If ShowQuestion("Are you sure you want to exit the program?") Then
-            ' Mono's Application.Exit raises FormClosing on the open pages, whose handlers would call
-            ' it again while gStatus is 0; with the status set they take the resetStatus path.
+            ' Mono's Application.Exit raises FormClosing on the open pages; with gStatus set, their
+            ' handlers take the resetStatus path. Each page's FormClosing sets it the same way before
+            ' its own Application.Exit, which raises FormClosing on that page again.
             setStatus()
             Application.Exit()
         End If

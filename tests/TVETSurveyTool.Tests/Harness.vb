@@ -184,7 +184,7 @@ Public Module Harness
         Return grid.Controls.OfType(Of DataGridView)().Single()
     End Function
 
-    Private Sub Raise(ByVal target As Control, ByVal method As String, ByVal ParamArray args() As Object)
+    Friend Sub Raise(ByVal target As Control, ByVal method As String, ByVal ParamArray args() As Object)
         Dim handler As MethodInfo = target.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).First(Function(m) m.Name = method AndAlso m.GetParameters().Length = args.Length)
         handler.Invoke(target, args)
     End Sub

@@ -115,4 +115,35 @@ Public Class StartTests
                 Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub FailedQueryIsLoggedShownAndEndsTheProgram()
+        InProgram(
+            Sub()
+                ChosenSite()
+                ExecuteNonResultQuery("drop table tbl_SNEstudentEnrolment")
+                ' The program's own way with an error no code catches, as on a user's run.
+                Application.SetUnhandledExceptionMode(UnhandledExceptionMode.Automatic)
+                Forms.frmMainMenu.Show()
+                Forms.frmMainMenu.cmdSNE.PerformClick()
+                Assert.Contains("Error Executing: ""Select * from tbl_SNEstudentEnrolment where collegeemisnumber = 100 and campusemisnumber = 7", IO.File.ReadAllText(Application.StartupPath & "\Log\Error.txt"))
+                Assert.Equal("An ERROR has occured. Please check the log file for details.", Messages.Single())
+                Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PageClosedByItsCloseBoxEndsTheProgram()
+        InProgram(
+            Sub()
+                ChosenSite()
+                Forms.frmMainMenu.Show()
+                Forms.frmMainMenu.cmdGeneralInformation.PerformClick()
+                ' The close box sends the window WM_CLOSE.
+                Dim page As frmGeneralInformation = OpenForm(Of frmGeneralInformation)()
+                Raise(page, "WndProc", Message.Create(page.Handle, &H10, IntPtr.Zero, IntPtr.Zero))
+                Assert.Empty(Messages)
+                Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
+            End Sub)
+    End Sub
 End Class
