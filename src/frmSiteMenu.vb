@@ -237,6 +237,10 @@ Public Class frmSiteMenu
         ExecuteNonResultQuery("Delete from tbl_StudentPopulationGroupNSC where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & tempCampusEMIS)
         ExecuteNonResultQuery("Delete from tbl_StudentPopulationGroupOcc where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & tempCampusEMIS)
         ExecuteNonResultQuery("Delete from tbl_StudentRegistration where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & tempCampusEMIS)
+        ExecuteNonResultQuery("Delete from tbl_AnnexureA where collegeemisnumber = ? and campusemisnumber = ?", gCollegeEMIS, nCampusNumber)
+        ExecuteNonResultQuery("Delete from tbl_QualificationEnrolment where collegeemisnumber = ? and campusemisnumber = ?", gCollegeEMIS, nCampusNumber)
+        ExecuteNonResultQuery("Delete from tbl_ShortCourses where collegeemisnumber = ? and campusemisnumber = ?", gCollegeEMIS, nCampusNumber)
+        ExecuteNonResultQuery("Delete from tbl_StudentEnrolmentInternational where collegeemisnumber = ? and campusemisnumber = ?", gCollegeEMIS, nCampusNumber)
 
         Me.Cursor = Cursors.Default
     End Sub

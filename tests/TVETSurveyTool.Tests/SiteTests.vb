@@ -37,14 +37,17 @@ Public Class SiteTests
             Sub()
                 ChosenSite()
                 ExecuteNonResultQuery("insert into tbl_GeneralCollegeInformation (COllegename, CollegeEmisNumber, CampusName, Province, campusnumber, surveyyear, ProvinceCD) values (?, ?, ?, ?, ?, ?, ?)", "Test College", 100, "Annex", "WC", 8, gYear, 1)
-                ExecuteNonResultQuery("insert into tbl_NumberStaff (CollegeEmisNumber, CampusEmisNumber, Quantity) values (?, ?, ?)", 100, 8, 5)
+                Dim siteTables = {"tbl_NumberStaff", "tbl_AnnexureA", "tbl_QualificationEnrolment", "tbl_ShortCourses", "tbl_StudentEnrolmentInternational"}
+                For Each table As String In siteTables
+                    ExecuteNonResultQuery("insert into " & table & " (CollegeEmisNumber, CampusEmisNumber) values (?, ?)", 100, 8)
+                Next
                 Forms.frmSiteMenu.Show()
                 Forms.frmSiteMenu.txtRow.Text = "1"
                 Answer(DialogResult.Yes)
                 Forms.frmSiteMenu.cmdRemove.PerformClick()
                 Assert.Equal({"1", "7", "Main Campus", ""}, {1, 2, 3, 4}.Select(Function(c) GetSpreadCellValue(Forms.frmSiteMenu.gridSites, c, 4)).Take(3).Concat({GetSpreadCellValue(Forms.frmSiteMenu.gridSites, 3, 5)}))
                 Assert.Equal(0, ExecuteResultQuery("select * from tbl_GeneralCollegeInformation where campusnumber = 8").Rows.Count)
-                Assert.Equal(0, ExecuteResultQuery("select * from tbl_NumberStaff").Rows.Count)
+                Assert.All(siteTables, Sub(table) Assert.Equal(0, ExecuteResultQuery("select * from " & table).Rows.Count))
             End Sub)
     End Sub
 
