@@ -21,8 +21,13 @@ Public Class frmDatabase
             Exit Sub
         End If
 
+        Try
+            System.IO.File.Create(path).Dispose()
+        Catch ex As Exception
+            ShowMessage("A database can't have this name. Please enter another name.", "User Message")
+            Exit Sub
+        End Try
         Me.Cursor = Cursors.WaitCursor
-        System.IO.File.Create(path).Dispose()
         CurrentDatabase = path
         Try
             CreateSurveyTables()
