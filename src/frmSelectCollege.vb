@@ -28,10 +28,20 @@ Public Class frmSelectCollege
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' Add College is a dialog over the list: closing it comes back here. A college added there
+    ''' has shown the site list, and the list closes.
+    ''' </summary>
     Private Sub cmdAddCollege_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddCollege.Click
-        frmAddCollege.Show()
-        setStatus()
-        Me.Close()
+        frmAddCollege.ShowDialog()
+        If IsDisposed Then
+            ' The dialog's Exit has closed every form, this one too; under Mono that ends only
+            ' the dialog's message loop, so the program ends here.
+            End
+        ElseIf Application.OpenForms.OfType(Of frmSiteMenu)().Any() Then
+            setStatus()
+            Me.Close()
+        End If
     End Sub
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click

@@ -11,11 +11,15 @@ Public Class StartTests
                 Forms.frmDatabase.cmdCreate.PerformClick()
                 Assert.True(IO.File.Exists(DatabasePath & "\Survey A.mdb"))
                 Assert.Equal(0, OpenForm(Of frmSelectCollege)().lstColleges.Items.Count)
+                WhenShown(Of frmAddCollege)(
+                    Sub(dialog)
+                        dialog.txtCollegeEMIS.Text = "4711"
+                        dialog.txtCollegeName.Text = "Karoo College"
+                        dialog.cmdContinue.PerformClick()
+                    End Sub)
                 OpenForm(Of frmSelectCollege)().cmdAddCollege.PerformClick()
-                OpenForm(Of frmAddCollege)().txtCollegeEMIS.Text = "4711"
-                OpenForm(Of frmAddCollege)().txtCollegeName.Text = "Karoo College"
-                OpenForm(Of frmAddCollege)().cmdContinue.PerformClick()
                 Assert.Contains("Karoo College", OpenForm(Of frmSiteMenu)().Text)
+                Assert.Null(OpenForm(Of frmSelectCollege)())
                 Assert.Contains("4711", OpenForm(Of frmSiteMenu)().Text)
                 Assert.Empty(Messages)
             End Sub)
@@ -86,6 +90,27 @@ Public Class StartTests
                 Forms.frmSelectDatabase.lstFiles.SelectedIndex = 0
                 Forms.frmSelectDatabase.cmdContinue.PerformClick()
                 Assert.Contains("Lowveld College", OpenForm(Of frmSiteMenu)().Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddCollegeClosedAfterADuplicateLeadsBackToTheList()
+        InProgram(
+            Sub()
+                CurrentDatabase = SurveyDatabase("Survey", 4711, "Karoo College")
+                Forms.frmSelectCollege.Show()
+                WhenShown(Of frmAddCollege)(
+                    Sub(dialog)
+                        dialog.txtCollegeEMIS.Text = "4711"
+                        dialog.txtCollegeName.Text = "Karoo Skills"
+                        dialog.cmdContinue.PerformClick()
+                        dialog.Close()
+                    End Sub)
+                Forms.frmSelectCollege.cmdAddCollege.PerformClick()
+                Assert.Contains("Please select your college from the list", Messages.Single())
+                Forms.frmSelectCollege.lstColleges.SelectedIndex = 0
+                Forms.frmSelectCollege.cmdContinue.PerformClick()
+                Assert.Contains("Karoo College", OpenForm(Of frmSiteMenu)().Text)
             End Sub)
     End Sub
 
