@@ -163,10 +163,11 @@ Public Class frmSelectEducator
                 ShowMessage("There is already an existing educator whose ID Number is " & str & ".", "User Message")
             Else
                 If str <> "" Then
-                    ' Both tables are updated, so the qualification rows stay linked to the
-                    ' renamed staff member.
+                    ' All three tables are updated, so the qualification and teaching hours rows
+                    ' stay linked to the renamed staff member.
                     ExecuteNonResultQuery("update tbl_Personnel set Idnumber = '" & safesql(str) & "' where Idnumber = '" & safesql(gEducatorID) & "'")
                     ExecuteNonResultQuery("update tbl_lecturer_Qualificationtypes set Idnumber = '" & safesql(str) & "' where Idnumber = '" & safesql(gEducatorID) & "'")
+                    ExecuteNonResultQuery("update tbl_Lectur_Hours set Idnumber = ? where Idnumber = ?", str, gEducatorID)
                 Else
                     ShowMessage("You have not entered a new ID number for the staff member", "User Message")
                     ' Leaves the selection and the grid unchanged.
@@ -192,9 +193,10 @@ Public Class frmSelectEducator
             If ShowQuestion("This action will delete all the data for " & VName & " and CANNOT be reversed. Are you sure you want to continue?", "User Question?") Then
                 If ShowQuestion("Are you sure you want to delete?", "User Question?") Then
                     ExecuteNonResultQuery("DELETE * FROM tbl_Personnel WHERE IDNumber = '" & safesql(gEducatorID) & "'")
-                    ' Removes the qualification rows stored under the same ID as the personnel
-                    ' row.
+                    ' Removes the qualification and teaching hours rows stored under the same ID
+                    ' as the personnel row.
                     ExecuteNonResultQuery("DELETE * FROM tbl_lecturer_Qualificationtypes  WHERE IDNumber = '" & safesql(gEducatorID) & "'")
+                    ExecuteNonResultQuery("DELETE * FROM tbl_Lectur_Hours WHERE IDNumber = ?", gEducatorID)
                     gEducatorID = ""
                     GetEducators()
                 End If

@@ -138,7 +138,8 @@ Public Module Harness
 
     ''' <summary>
     ''' The grid's user: keys and clicks reach the grid as they do from the keyboard and mouse.
-    ''' TypeInto goes to the cell, types the text (an empty text presses Delete) and presses Enter.
+    ''' TypeInto goes to the cell, types the text key by key (an empty text presses Delete) and
+    ''' presses Enter.
     ''' </summary>
     Public Sub TypeInto(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer, ByVal text As String)
         MoveTo(grid, col, row)
@@ -149,7 +150,11 @@ Public Module Harness
         Raise(Cells(grid), "OnKeyPress", New KeyPressEventArgs(text(0)))
         Dim editor As TextBox = grid.Controls.OfType(Of TextBox)().Single()
         ' A locked cell opens no editor: the user's typing goes nowhere.
-        If editor.Visible Then editor.Text = text
+        For Each key As Char In text.Substring(1)
+            Dim press As New KeyPressEventArgs(key)
+            Raise(editor, "OnKeyPress", press)
+            If editor.Visible AndAlso Not press.Handled Then editor.SelectedText = key
+        Next
         Press(grid, Keys.Enter)
     End Sub
 

@@ -7,10 +7,14 @@ Public Class StaffTests
         Return OpenForm(Of frmSelectEducator)()
     End Function
 
-    ''' <summary>A staff member of the chosen site as the details page stores one, with qualification 1 ticked.</summary>
+    ''' <summary>
+    ''' A staff member of the chosen site as the details page stores one, with qualification 1
+    ''' ticked and 30 teaching hours in programme type 3.
+    ''' </summary>
     Private Sub StoredStaffMember(ByVal id As String, ByVal surname As String)
         ExecuteNonResultQuery("insert into tbl_Personnel(CollegeEmisnumber,CampusEMISNumber,Initials,Surname,IDNumber,CitizenStatusCD,SurveyYear) values (?,?,?,?,?,?,?)", gCollegeEMIS, gCampusEMIS, "AB", surname, id, 1, gYear)
         ExecuteNonResultQuery("insert into tbl_Lecturer_qualificationtypes(NatEMIS,datayear,IDNumber,qualificationCD) values (?,?,?,?)", gCollegeEMIS, gYear, id, 1)
+        ExecuteNonResultQuery("insert into tbl_Lectur_Hours(NatEMIS,DataYear,IDNumber,ProgrammeTypeCD,TeachingHours) values (?,?,?,?,?)", gCollegeEMIS, gYear, id, 3, 30)
     End Sub
 
     Private Function BackColorAt(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer) As Color
@@ -37,6 +41,20 @@ Public Class StaffTests
                 ' (7,10) is labelled staff category 3, gender 2, duration 2, appointment nature 2.
                 Dim stored As DataRow = ExecuteResultQuery("select * from tbl_NumberStaff where Quantity = 3").Rows(0)
                 Assert.Equal({3, 2, 2, 2}, {"StaffCategoryCD", "GenderCD", "DurationCD", "AppointmentNatureCD"}.Select(Function(c) CInt(stored(c))))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StaffNumberThatIsNotWholeIsNotStored()
+        InProgram(
+            Sub()
+                ChosenSite()
+                Forms.frmMainMenu.Show()
+                Forms.frmMainMenu.cmdStaff.PerformClick()
+                Dim page As frmStaffInformation = OpenForm(Of frmStaffInformation)()
+                TypeInto(page.gridStaffInfo, 5, 6, "3.5")
+                page.cmdSave.PerformClick()
+                Assert.Equal(0, ExecuteResultQuery("select * from tbl_NumberStaff").Rows.Count)
             End Sub)
     End Sub
 
@@ -125,6 +143,8 @@ Public Class StaffTests
                 Dim q2 As frmQualifications2 = OpenForm(Of frmQualifications2)()
                 ClickCell(q2.gridQual, 9, 9)
                 TypeInto(q2.gridQual, 4, 28, "20")
+                ' Not a whole number: not stored, as the page reads it.
+                TypeInto(q2.gridQual, 6, 28, "2.5")
                 TypeInto(q2.gridQual, 8, 31, "4")
                 q2.cmdSave.PerformClick()
                 q2.cmdStaffList.PerformClick()
@@ -156,6 +176,8 @@ Public Class StaffTests
                 Assert.Equal("Mokoena", GetSpreadCellValue(OpenForm(Of frmEducatorData)().grid, 7, 5))
                 OpenForm(Of frmEducatorData)().cmdQualifications.PerformClick()
                 Assert.Equal("1", GetSpreadCellValue(OpenForm(Of frmQualifications1)().gridQual, 3, 3))
+                OpenForm(Of frmQualifications1)().cmdNext.PerformClick()
+                Assert.Equal("30", GetSpreadCellValue(OpenForm(Of frmQualifications2)().gridQual, 4, 27))
             End Sub)
     End Sub
 
@@ -172,7 +194,9 @@ Public Class StaffTests
                 list.cmdDelete.PerformClick()
                 Assert.Equal({1, 1}, {list.gridEducator.MaxRows, CInt(list.txtNumber.Text)})
                 Assert.Equal("AB  Naidoo", GetSpreadCellValue(list.gridEducator, 1, 1))
-                Assert.Equal({"222"}, ExecuteResultQuery("select IDNumber from tbl_Lecturer_qualificationtypes").Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()))
+                For Each table As String In {"tbl_Lecturer_qualificationtypes", "tbl_Lectur_Hours"}
+                    Assert.Equal({"222"}, ExecuteResultQuery("select IDNumber from " & table).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()))
+                Next
             End Sub)
     End Sub
 End Class
