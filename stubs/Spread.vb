@@ -5,8 +5,8 @@
 '
 ' Sheet: at EndInit the grid reads the string "<grid name>.Sheet" from its form's .resx. A grid
 ' without one has an empty sheet of 20 columns x 100 rows of plain text cells. One statement a line,
-' "size" first; blank lines and lines starting with # are ignored; <cols> and <rows> are a number or
-' an inclusive range such as 4-201:
+' "size" first; blank lines and lines starting with # are ignored; <cols> and <rows> are a number,
+' an inclusive range such as 4-201, or a comma list of these such as 3,5,7-9:
 '   size <cols> <rows>                   MaxCols and MaxRows
 '   label <col> <row> <text>             static text to the end of the line; the cell is locked
 '   span <col> <row> <cols> <rows>       joined cells, as AddCellSpan (one overlapping an earlier span is ignored)
@@ -19,7 +19,12 @@
 '   combo <cols> <rows> <item>|<item>    combo boxes: Value is the chosen item's index, "" for none
 '   date <cols> <rows>                   date cells: typed, shown and set as dd/mm/yy; Value is MMDDYYYY
 '                                        ("" when the text is no date, which an edit won't leave)
-' A label in row 0 is its column's heading, shown and printed above the cells.
+'   sum <cols> <rows> <cols> <rows>      total cells, locked, as formula cells: each shows the sum of the whole
+'                                        numbers in the second block of cells, kept current as cells change; "="
+'                                        there stands for the total's own column or row (sum 13 4-6 3,5 = totals
+'                                        columns 3 and 5 of each row 4 to 6)
+' A label in row 0 is its column's heading, shown and printed above the cells. Shrinking the sheet
+' (MaxRows, MaxCols) drops the cells, spans and row heights of the rows it cuts.
 ' A character is 7 pixels and a point 4/3 pixel at the forms' designed font (AutoScaleDimensions
 ' 6 x 13), both scaled as the form scales itself to its font (a 632-pixel grid holds 87 characters
 ' and a scroll bar). Every other cell is a plain unlocked text cell. Text is centred vertically and left-aligned (whole
@@ -103,8 +108,19 @@ Namespace AxFPSpread
 
         ''' <summary>A cell's data and state. Kind is "" (text), "int", "check", "combo" or "date".</summary>
         Private Class Cell
-            Public Text As String = "", Kind As String = "", Items As String() = {}, Locked, Multi As Boolean
+            Public Kind As String = "", Items As String() = {}, Locked, Multi As Boolean
             Public Back As Color = Color.Empty, HAlign As Integer = -1, VAlign As Integer = 1
+            ''' <summary>A total cell's sum (see "sum"), which its Text always shows.</summary>
+            Public Total As Func(Of String)
+            Private data As String = ""
+            Public Property Text As String
+                Get
+                    Return If(Total Is Nothing, data, Total())
+                End Get
+                Set(ByVal value As String)
+                    data = value
+                End Set
+            End Property
             Public Sub Apply(ByVal what As String, ByVal rest As String)
                 Select Case what
                     Case "label" : Text = rest : Locked = True
@@ -331,6 +347,7 @@ Namespace AxFPSpread
                         Case "width" : set_ColWidth(CInt(t(1)), Val(t(2)))
                         Case "height" : RowHeight(CInt(t(1))) = Val(t(2))
                         Case "label", "lock", "int", "check", "combo", "date" : ForCells(t(1), t(2), Sub(x) x.Apply(t(0), rest))
+                        Case "sum" : AddTotals(t(1), t(2), t(3), t(4))
                         Case Else : Throw New FormatException("unknown statement")
                     End Select
                 Catch ex As Exception
@@ -340,10 +357,32 @@ Namespace AxFPSpread
         End Sub
 
         Private Sub ForCells(ByVal cols As String, ByVal rows As String, ByVal act As Action(Of Cell))
-            Dim a = cols.Split("-"c), b = rows.Split("-"c)
-            For c = CInt(a(0)) To CInt(a(a.Length - 1))
-                For r = CInt(b(0)) To CInt(b(b.Length - 1))
+            For Each c In Numbers(cols)
+                For Each r In Numbers(rows)
                     If Inside(c, r) Then act(At(c, r))
+                Next
+            Next
+        End Sub
+
+        ''' <summary>The numbers a sheet statement's cols or rows stand for.</summary>
+        Private Shared Function Numbers(ByVal spec As String) As IEnumerable(Of Integer)
+            Return spec.Split(","c).SelectMany(Function(part)
+                                                   Dim b = part.Split("-"c)
+                                                   Return Enumerable.Range(CInt(b(0)), CInt(b(b.Length - 1)) - CInt(b(0)) + 1)
+                                               End Function)
+        End Function
+
+        ''' <summary>The "sum" statement: right-aligned locked cells that each total their block.</summary>
+        Private Sub AddTotals(ByVal cols As String, ByVal rows As String, ByVal fromCols As String, ByVal fromRows As String)
+            For Each c In Numbers(cols)
+                For Each r In Numbers(rows)
+                    If Not Inside(c, r) Then Continue For
+                    Dim from = (From fc In Numbers(If(fromCols = "=", CStr(c), fromCols)) From fr In Numbers(If(fromRows = "=", CStr(r), fromRows)) Select New Point(fc, fr)).ToList()
+                    With At(c, r)
+                        .Kind = "int"
+                        .Locked = True
+                        .Total = Function() CStr(from.Sum(Function(p) If(Long.TryParse(Peek(p.X, p.Y).Text, Nothing), CLng(Peek(p.X, p.Y).Text), 0L)))
+                    End With
                 Next
             Next
         End Sub
@@ -415,9 +454,11 @@ Namespace AxFPSpread
 
         Private Sub Crop()
             CloseEditor(True)
-            For Each k In cells.Keys.Where(Function(p) p.X > mCols OrElse p.Y > mRows).ToList() : cells.Remove(k) : Next
+            Dim cut = cells.Keys.Where(Function(p) p.X > mCols OrElse p.Y > mRows).ToList()
+            Dim cutRows = cut.Select(Function(p) p.Y).Concat(spans.Where(Function(s) s.Right - 1 > mCols OrElse s.Bottom - 1 > mRows).SelectMany(Function(s) Enumerable.Range(s.Y, s.Height))).ToList()
+            For Each k In cut : cells.Remove(k) : Next
             spans = spans.Select(Function(s) Rectangle.Intersect(s, New Rectangle(1, 1, mCols, mRows))).Where(Function(s) s.Width > 1 OrElse s.Height > 1).ToList()
-            For Each k In Heights.Keys.Where(Function(n) n > mRows).ToList() : Heights.Remove(k) : Next
+            For Each k In Heights.Keys.Where(Function(n) n > mRows OrElse cutRows.Contains(n)).ToList() : Heights.Remove(k) : Next
             For Each k In widths.Keys.Where(Function(n) n > mCols).ToList() : widths.Remove(k) : Next
             Relayout()
         End Sub
@@ -668,7 +709,8 @@ Namespace AxFPSpread
             menu.Font = Font
             For i = 0 To x.Items.Length - 1
                 Dim k = i
-                CType(menu.Items.Add(x.Items(i), Nothing, Sub() Edited(sp, CStr(k))), ToolStripMenuItem).Checked = (x.Text = CStr(i))
+                ' "&&" shows an item's "&" as it is, not as a mnemonic.
+                CType(menu.Items.Add(x.Items(i).Replace("&", "&&"), Nothing, Sub() Edited(sp, CStr(k))), ToolStripMenuItem).Checked = (x.Text = CStr(i))
             Next
             Dim rc = CurRect()
             menu.Show(dgv, New Point(rc.Left, rc.Bottom))
@@ -712,6 +754,7 @@ Namespace AxFPSpread
         Private Sub ed_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ed.TextChanged
             If opening Then Return
             At(edAt.X, edAt.Y).Text = ed.Text
+            dgv.Invalidate()
             RaiseEvent EditChange(Me, New _DSpreadEvents_EditChangeEvent(edAt.X, edAt.Y))
         End Sub
 

@@ -164,12 +164,12 @@ Public Module Harness
         Raise(Cells(grid), "OnCellMouseClick", New DataGridViewCellMouseEventArgs(col - 1, row - 1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
     End Sub
 
-    ''' <summary>Opens the combo box of the cell (F4) and clicks its item.</summary>
+    ''' <summary>Opens the combo box of the cell (F4) and clicks the item of this text ("&amp;&amp;" in the list shows "&amp;").</summary>
     Public Sub Choose(ByVal grid As AxFPSpread.AxvaSpread, ByVal col As Integer, ByVal row As Integer, ByVal item As String)
         MoveTo(grid, col, row)
         Press(grid, Keys.F4)
         Dim list As ContextMenuStrip = CType(grid.GetType().GetField("menu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid), ContextMenuStrip)
-        list.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = item).PerformClick()
+        list.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text.Replace("&&", "&") = item).PerformClick()
         list.Close()
     End Sub
 

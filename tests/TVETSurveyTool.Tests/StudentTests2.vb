@@ -115,6 +115,29 @@ Public Class StudentTests2
     End Sub
 
     <Fact>
+    Public Sub NscTotalsFollowTheTypedCountsOnScreenAndInThePrint()
+        InProgram(
+            Sub()
+                ChosenSite()
+                Forms.frmMainMenu.Show()
+                Forms.frmMainMenu.cmdNSC.PerformClick()
+                Dim page = OpenForm(Of frmStudentEnrolment)()
+                page.cmdPrintPage.PerformClick()
+                Dim before As Bitmap = Printed("frmStudentEnrolment_result_1")
+                ' Grade 10: African male 5, White female 2, Other male 7.
+                TypeInto(page.grid, 3, 4, "5")
+                TypeInto(page.grid, 6, 4, "2")
+                TypeInto(page.grid, 11, 4, "7")
+                Dim totals = {({13, 4}), ({14, 4}), ({13, 5}), ({3, 7}), ({11, 7}), ({13, 7}), ({14, 7})}
+                Assert.Equal({"12", "2", "0", "5", "7", "12", "2"}, totals.Select(Function(c) GetSpreadCellValue(page.grid, c(0), c(1))))
+                page.cmdPrintPage.PerformClick()
+                ' Only the Grade 10 line and the Total line differ from the first print.
+                Dim changed As List(Of Integer) = ChangedRows(before, Printed("frmStudentEnrolment_result_1"))
+                Assert.Equal(2, changed.Where(Function(y, i) i = 0 OrElse changed(i - 1) <> y - 1).Count())
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnnexureATotalOnPage4AddsPages1And4()
         InProgram(
             Sub()
