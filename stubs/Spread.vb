@@ -381,7 +381,12 @@ Namespace AxFPSpread
                     With At(c, r)
                         .Kind = "int"
                         .Locked = True
-                        .Total = Function() CStr(from.Sum(Function(p) If(Long.TryParse(Peek(p.X, p.Y).Text, Nothing), CLng(Peek(p.X, p.Y).Text), 0L)))
+                        .Total = Function() CStr(from.Sum(Function(p)
+                                                              ' A text that is no whole number counts as 0.
+                                                              Dim n As Long
+                                                              Long.TryParse(Peek(p.X, p.Y).Text, n)
+                                                              Return n
+                                                          End Function))
                     End With
                 Next
             Next
