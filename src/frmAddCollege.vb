@@ -58,5 +58,6 @@ Public Class frmAddCollege
                 Close()
             End If
         End If
+        Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 End Class

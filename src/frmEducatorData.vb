@@ -159,7 +159,7 @@ Public Class frmEducatorData
                                ",Nationality = '" & safesql(sNationality) & _
                                "', CitizenStatusCD = " & Val(sCitizen) & _
                                ",Profbody = " & Val(sProfBody) & _
-                               ",ProfBodyName = '" & safesql(sProfBodyName) & "' where IDNumber = '" & safesql(gEducatorID) & "'")
+                               ",ProfBodyName = '" & safesql(sProfBodyName) & "' where IDNumber = '" & safesql(gEducatorID) & "' and CollegeEMISNumber = ?", gCollegeEMIS)
         Else
             'That staff member was not found in the database - insert him/her
             Call ExecuteNonResultQuery("insert into tbl_Personnel(CollegeEmisnumber,CampusEMISNumber,StaffCategoryCD,Title,Initials,Surname,IDNumber,GenderCD,CitizenStatusCD,Nationality,Age,raceCD, disabilityCD,disabilityother,SurveyYear,profbody,profbodyname) values (" & _
@@ -193,7 +193,7 @@ Public Class frmEducatorData
         Dim iLength As Integer
         Dim dt As DataTable
         Dim dr As DataRow
-        dt = ExecuteResultQuery("Select * from tbl_Personnel WHERE IDNumber = '" & safesql(gEducatorID) & "'")
+        dt = ExecuteResultQuery("Select * from tbl_Personnel WHERE IDNumber = '" & safesql(gEducatorID) & "' and CollegeEMISNumber = ?", gCollegeEMIS)
         ' For a new staff member, both ID cells in row 9 are unlocked and the ID is prefilled in
         ' column 2.
         If dt.Rows.Count = 0 Then
@@ -231,8 +231,8 @@ Public Class frmEducatorData
                 sAgeFull = dr("Age").ToString
 
                 ' Age is split by position, and values under 7 digits leave the cell blank. For
-                ' example, 12345678 shows as 34/12/78 and 1234567 shows as 23/01/67. On save, Val
-                ' reads this cell only up to the first slash, so "34/12/78" is stored as 34.
+                ' example, 12345678 shows as 34/12/78 and 1234567 shows as 23/01/67. On save, the
+                ' date cell's Value gives the date back as MMDDYYYY, so 05/03/75 is stored as 3051975.
                 If sAgeFull.Length >= 7 Then
                     iLength = sAgeFull.Length
                     sAgeDate = sAgeFull.Substring(iLength - 2)

@@ -154,11 +154,11 @@ Public Class frmGeneralInfo
             Exit Sub
         End If
 
-        If lon <= 15.999999 Or lon >= 34 Then
+        If Not Double.TryParse(lon, Nothing) OrElse lon <= 15.999999 OrElse lon >= 34 Then
             ShowMessage("Longitude value must be between 16 and 33.", "User Message")
             Exit Sub
         End If
-        If lat <= -35.000001 Or lat >= -21.999999 Then
+        If Not Double.TryParse(lat, Nothing) OrElse lat <= -35.000001 OrElse lat >= -21.999999 Then
             ShowMessage("Latitude value must be between -35 and -22.", "User Message")
             Exit Sub
         End If
@@ -369,7 +369,7 @@ Public Class frmGeneralInfo
                 streetIndex = drCollegeinfo("physical_street").ToString.IndexOf(" ")
                 houseNumber = drCollegeinfo("physical_street").ToString.Length - streetIndex
                 streetNameLenght = drCollegeinfo("physical_street").ToString.Length
-                streetName = drCollegeinfo("physical_street").ToString.Substring(0, streetNameLenght - houseNumber)
+                streetName = drCollegeinfo("physical_street").ToString.Substring(0, Math.Max(0, streetNameLenght - houseNumber))
                 streetNumber = drCollegeinfo("physical_street").ToString.Substring(streetIndex + 1, houseNumber - 1)
 
                 Me.gridGeneralInfo.SetText(8, 14, streetName)

@@ -428,15 +428,15 @@ Public Class frmGeneralInformation
             ShowMessage("You need to enter the Latitude.", "User Message")
             Exit Sub
         End If
-        ' The cell text is converted to Double for the comparison, so non-numeric text raises an
-        ' exception here. Accepted values lie strictly between 15.999999 and 34. For example, 16
-        ' and 33.9 pass, while 15.999999 and 34 fail.
-        If longitude <= 15.999999 Or longitude >= 34 Then
+        ' Text that is not a number is refused with the range message. The cell text is converted
+        ' to Double for the comparison. Accepted values lie strictly between 15.999999 and 34. For
+        ' example, 16 and 33.9 pass, while 15.999999 and 34 fail.
+        If Not Double.TryParse(longitude, Nothing) OrElse longitude <= 15.999999 OrElse longitude >= 34 Then
             ShowMessage("Longitude value must be between 16 and 33.", "User Message")
             Exit Sub
         End If
         ' Bounds are exclusive. -35 and -22 both pass, while -35.000001 and -21.999999 fail.
-        If latitude <= -35.000001 Or latitude >= -21.999999 Then
+        If Not Double.TryParse(latitude, Nothing) OrElse latitude <= -35.000001 OrElse latitude >= -21.999999 Then
             ShowMessage("Latitude value must be between -35 and -22.", "User Message")
             Exit Sub
         End If
@@ -536,11 +536,12 @@ Public Class frmGeneralInformation
                 ' 10, len = 11, a = Substring(0, 2) = "12", b = Substring(3, 9) = "Main Road".
                 ' With no number saved the value is " Main Road", giving a = "" and b = "Main
                 ' Road". A number that contains a space, such as "12 A", comes back as "12" and "A
-                ' Main Road". A stored value with no space makes Substring throw.
+                ' Main Road". A stored value with no space comes back whole as the street, with no
+                ' number.
                 len = r("physical_street").ToString.IndexOf(" ")
                 len1 = r("physical_street").ToString.Length - len
                 len = r("physical_street").ToString.Length - 1
-                a = r("physical_street").ToString.Substring(0, len - len1 + 1)
+                a = r("physical_street").ToString.Substring(0, Math.Max(0, len - len1 + 1))
                 b = r("physical_street").ToString.Substring(len - len1 + 2, len1 - 1)
                 grid.SetText(8, 17, a)
                 grid.SetText(8, 18, b)

@@ -88,7 +88,7 @@ Public Class frmQualifications1
 
             ' Maps qualificationCD to grid row, skipping rows 5, 20 and 25: codes 1-2 go to rows
             ' 3-4, 3-16 to rows 6-19, 17-20 to rows 21-24, and 21-30 to rows 26-35. For example,
-            ' code 17 lands on row 21.
+            ' code 17 lands on row 21. Codes from 31 on belong to the second page and are skipped.
             Select Case CInt(row.Item("qualificationCD").ToString)
 
                 Case 1, 2
@@ -107,6 +107,10 @@ Public Class frmQualifications1
                 Case 21 To 30
 
                     num = CInt(row.Item("qualificationCD").ToString) + 5
+
+                Case Else
+
+                    Continue For
 
             End Select
 
@@ -181,7 +185,7 @@ Public Class frmQualifications1
                     Case 6 To 19
                         cmdSave.BackColor = Color.Yellow
 
-                    Case 21 To 35
+                    Case 21 To 24, 26 To 35
                         cmdSave.BackColor = Color.Yellow
 
                 End Select

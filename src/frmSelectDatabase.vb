@@ -28,7 +28,7 @@ Public Class frmSelectDatabase
         For Each dra In diar1
             s = dra.Name.ToString
             'show only databases 
-            If s.Substring(s.Length - 3, 1) = "m" Then '.mdb only 
+            If s.EndsWith(".mdb") Then '.mdb only 
                 'strip .mdb extension
                 s = s.Substring(0, s.Length - 4)
                 lstFiles.Items.Add(s)

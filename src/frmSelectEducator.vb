@@ -41,7 +41,7 @@ Public Class frmSelectEducator
         ' Clears the contents of columns 1 to 2, rows 1 to 500, before the row count is reset.
         gridEducator.ClearRange(1, 1, 2, 500, True)  'Clear contents only 
         Dim i As Integer = 1
-        Dim dtEducator As DataTable = ExecuteResultQuery("Select IDNumber,Initials,Surname from tbl_Personnel where CampusEmisNumber =" & gCampusEMIS)
+        Dim dtEducator As DataTable = ExecuteResultQuery("Select IDNumber,Initials,Surname from tbl_Personnel where CampusEmisNumber =" & gCampusEMIS & " and CollegeEMISNumber = ?", gCollegeEMIS)
         ' The grid has exactly one row per staff member. A campus with no staff gives an empty
         ' grid and a count of 0.
         gridEducator.MaxRows = dtEducator.Rows.Count

@@ -18,7 +18,6 @@ Public Class frmSiteMenu
         Me.Cursor = Cursors.WaitCursor
         SaveSites()
         Me.Cursor = Cursors.Default
-        cmdSave.BackColor = cmdExit.BackColor
         ' Saving clears the chosen campus, so a grid cell must be clicked again before entering
         ' site data.
         gCampusEMIS = 0
@@ -72,7 +71,8 @@ Public Class frmSiteMenu
                 'we have discovered a row with less data than others
                 BuildWarning(vEmisNumber1, vcampusName1, vProvince1, nSiteId)
                 ' The save stops at the first incomplete row. Rows above it have already been
-                ' written, and GetSites is skipped so the user's unsaved entries stay on screen.
+                ' written, and GetSites is skipped so the user's unsaved entries stay on screen and
+                ' the Save button stays yellow.
                 Exit Sub
             End If
 
@@ -103,6 +103,7 @@ Public Class frmSiteMenu
                 End If
             End If
         Next
+        cmdSave.BackColor = cmdExit.BackColor
         GetSites()
     End Sub
 
@@ -115,7 +116,7 @@ Public Class frmSiteMenu
             ExecuteNonResultQuery("UPDATE tbl_GeneralCollegeInformation SET collegename = '" & safesql(gCollegeName) & "', " & _
                                    "CampusName ='" & safesql(vcampusname) & "', " & _
                                    "Province = '" & vprovince & "'" & _
-                                  " WHERE CollegeEMISNumber = " & vcollegeEmis & " and campusnumber = " & vcampusEmis & " and SurveyYear = " & gYear)
+                                  " WHERE CollegeEMISNumber = " & vcollegeEmis & " and campusnumber = " & vcampusEmis)
         Else
             Dim sSQL As String
             Dim ssql1 As String

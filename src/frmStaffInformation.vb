@@ -160,7 +160,7 @@ Public Class frmStaffInformation
 
         objDataTableStaffInfo = ExecuteResultQuery("SELECT * FROM tbl_NumberStaff " & _
                                                     "WHERE CollegeEMISNumber = " & gCollegeEMIS & _
-                                                    " AND CampusEMISNumber = " & gCampusEMIS)
+                                                    " AND CampusEMISNumber = " & gCampusEMIS & " AND SurveyYear = ?", gYear)
 
 
         If objDataTableStaffInfo.Rows.Count = 0 Then Exit Sub

@@ -63,12 +63,13 @@ Module modDatabaseConnection
             localCon.Open()
             da.FillSchema(dt, SchemaType.Source)
             da.Fill(dt)
-            da.Dispose()
-            localCon.Close()
         Catch ex As Exception
             LogError(ex, query)
             ShowError("An ERROR has occured. Please check the log file for details.")
             Throw ex
+        Finally
+            da.Dispose()
+            localCon.Close()
         End Try
 
     End Sub
@@ -94,12 +95,13 @@ Module modDatabaseConnection
             localCon.Open()
             da.FillSchema(dt, SchemaType.Source)
             da.Fill(dt)
-            da.Dispose()
-            localCon.Close()
         Catch ex As Exception
             LogError(ex, query)
             ShowError("An ERROR has occured. Please check the log file for details.")
             Throw ex
+        Finally
+            da.Dispose()
+            localCon.Close()
         End Try
 
         Return dt

@@ -172,7 +172,7 @@ Module modGeneral
             ExecuteNonResultQuery("DELETE * FROM " & tablename & " WHERE " & "IDNumber = '" & safesql(LectureID) & "'")
         ElseIf Delcontrol = 2 Then
 
-            ExecuteNonResultQuery("DELETE * FROM " & tablename & " WHERE collegeemisnumber = " & gCollegeEMIS & " and " & "CampusEmisNumber = " & gCampusEMIS)
+            ExecuteNonResultQuery("DELETE * FROM " & tablename & " WHERE collegeemisnumber = " & gCollegeEMIS & " and " & "CampusEmisNumber = " & gCampusEMIS & " and SurveyYear = ?", gYear)
         ElseIf Delcontrol = 3 Then
 
             ExecuteNonResultQuery("DELETE * FROM " & tablename & " WHERE CampusEmisNumber = " & gCampusEMIS & " and " & "HeadCountTableTypeCD = " & vHeadCountType)

@@ -29,6 +29,14 @@ Public Class SiteTests
                 OpenForm(Of frmSiteMenu)().cmdSave.PerformClick()
                 Assert.Contains("without a province", Messages.Single())
                 Assert.Equal(2, ExecuteResultQuery("select * from tbl_GeneralCollegeInformation where campusnumber <> 0").Rows.Count)
+                Assert.Equal(Color.Yellow, OpenForm(Of frmSiteMenu)().cmdSave.BackColor)
+
+                ' A site stored in an earlier survey year takes its new name too.
+                ExecuteNonResultQuery("update tbl_GeneralCollegeInformation set SurveyYear = ? where campusnumber = 3", gYear - 1)
+                TypeInto(sites, 3, 4, "Bay View Campus")
+                Choose(sites, 4, 6, "FS")
+                OpenForm(Of frmSiteMenu)().cmdSave.PerformClick()
+                Assert.Equal("Bay View Campus", ExecuteResultQuery("select CampusName from tbl_GeneralCollegeInformation where campusnumber = 3").Rows(0)(0))
             End Sub)
     End Sub
     <Fact>
@@ -64,7 +72,7 @@ Public Class SiteTests
                 TypeInto(page.grid, 8, 19, "Beaufort West")
                 TypeInto(page.grid, 5, 26, "J Botha")
                 TypeInto(page.grid, 15, 30, "3")
-                TypeInto(page.grid, 6, 41, "22.58")
+                TypeInto(page.grid, 6, 41, "22.58 E")
                 TypeInto(page.grid, 6, 42, "-40")
                 ClickCell(page.grid, 5, 7)
                 ClickCell(page.grid, 11, 5)
@@ -72,7 +80,9 @@ Public Class SiteTests
                 ClickCell(page.grid, 11, 36)
                 Choose(page.grid, 9, 43, "E&T Provider")
                 page.cmdSave.PerformClick()
-                Assert.Equal("Latitude value must be between -35 and -22.", Messages.Single())
+                TypeInto(page.grid, 6, 41, "22.58")
+                page.cmdSave.PerformClick()
+                Assert.Equal({"Longitude value must be between 16 and 33.", "Latitude value must be between -35 and -22."}, Messages)
                 Assert.Equal(0, ExecuteResultQuery("select * from tbl_SETAAccreditation").Rows.Count)
 
                 TypeInto(page.grid, 6, 42, "-32.35")
@@ -83,7 +93,14 @@ Public Class SiteTests
                 Dim cells = {"8,17", "8,18", "5,26", "15,30", "6,42", "5,7", "11,5", "3,35", "11,36", "5,35", "9,43"}
                 Assert.Equal({"12", "Main Road", "J Botha", "3", "-32.35", "0", "1", "1", "1", "0", "1"},
                              cells.Select(Function(c) GetSpreadCellValue(page.grid, CInt(c.Split(","c)(0)), CInt(c.Split(","c)(1)))))
-                Assert.Single(Messages)
+                Assert.Equal(2, Messages.Count)
+
+                ' A street stored without a number comes back whole as the street.
+                ExecuteNonResultQuery("update tbl_GeneralCollegeInformation set Physical_Street = ?", "Main")
+                page.cmdMainMenu.PerformClick()
+                OpenForm(Of frmMainMenu)().cmdGeneralInformation.PerformClick()
+                page = OpenForm(Of frmGeneralInformation)()
+                Assert.Equal({"", "Main"}, {GetSpreadCellValue(page.grid, 8, 17), GetSpreadCellValue(page.grid, 8, 18)})
             End Sub)
     End Sub
 

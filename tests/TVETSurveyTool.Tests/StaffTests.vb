@@ -28,12 +28,16 @@ Public Class StaffTests
         InProgram(
             Sub()
                 ChosenSite()
+                ' A count of an earlier survey year is neither shown nor removed by this year's save.
+                ExecuteNonResultQuery("insert into tbl_NumberStaff (CollegeEMISNumber, CampusEMISNumber, EmploymentCD, DurationCD, AppointmentNatureCD, StaffCategoryCD, GenderCD, Quantity, SurveyYear) values (?,?,?,?,?,?,?,?,?)", gCollegeEMIS, gCampusEMIS, 0, 1, 1, 1, 1, 99, gYear - 1)
                 Forms.frmMainMenu.Show()
                 Forms.frmMainMenu.cmdStaff.PerformClick()
                 Dim page As frmStaffInformation = OpenForm(Of frmStaffInformation)()
+                Assert.Equal("", GetSpreadCellValue(page.gridStaffInfo, 4, 5))
                 TypeInto(page.gridStaffInfo, 4, 5, "12")
                 TypeInto(page.gridStaffInfo, 7, 10, "3")
                 page.cmdSave.PerformClick()
+                Assert.Equal(99, CInt(ExecuteResultQuery("select Quantity from tbl_NumberStaff where SurveyYear <> ?", gYear).Rows(0)(0)))
                 page.cmdMainMenu.PerformClick()
                 OpenForm(Of frmMainMenu)().cmdStaff.PerformClick()
                 page = OpenForm(Of frmStaffInformation)()
@@ -63,6 +67,8 @@ Public Class StaffTests
         InProgram(
             Sub()
                 ChosenSite()
+                ' Another college's staff member at a site of the same number is not on this list.
+                ExecuteNonResultQuery("insert into tbl_Personnel(CollegeEmisnumber,CampusEMISNumber,Initials,Surname,IDNumber,SurveyYear) values (?,?,?,?,?,?)", 200, gCampusEMIS, "CD", "Other", "6001015009081", gYear)
                 AnswerInput("7501015009087")
                 StaffList().cmdAddNew.PerformClick()
                 ' Through Lecturer Qualifications and back, the details page is a new one.
@@ -76,7 +82,7 @@ Public Class StaffTests
                 page.cmdSave.PerformClick()
                 page.cmdStaffList.PerformClick()
                 Dim list As frmSelectEducator = OpenForm(Of frmSelectEducator)()
-                Assert.Equal({"AB  Mokoena", "7501015009087"}, {1, 2}.Select(Function(c) GetSpreadCellValue(list.gridEducator, c, 1)))
+                Assert.Equal({"AB  Mokoena", "7501015009087", "1"}, {1, 2}.Select(Function(c) GetSpreadCellValue(list.gridEducator, c, 1)).Concat({list.txtNumber.Text}))
                 ClickCell(list.gridEducator, 1, 1)
                 list.cmdEdit.PerformClick()
                 page = OpenForm(Of frmEducatorData)()
