@@ -91,8 +91,9 @@ Public Class frmLearnerInformation
                 grid.Col = intGridCol
                 grid.Row = intRow
                 strData = grid.Value.ToString()
-                ' Blank and zero cells are not stored, so a zero never gets its own row.
-                If strData = "" Or strData = "0" Then GoTo NextCol
+                ' Blank and zero cells are not stored, so a zero never gets its own row. Nor is text
+                ' that is not a whole number, which CInt could not convert.
+                If strData = "" Or strData = "0" Or Not Integer.TryParse(strData, Nothing) Then GoTo NextCol
 
                 ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc" & _
                                         "(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)" & _

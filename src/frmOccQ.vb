@@ -77,11 +77,14 @@ Public Class frmOccQ
             grid.SetText(2, rowNumber, row("NQFID"))
             rowH = grid.RowHeight(0)
             ' Titles of 76 to 150 characters get twice the sheet's plain row height (row 0's,
-            ' which nothing resizes) and longer ones three times, so a reload keeps the height.
+            ' which nothing resizes), longer ones three times and shorter ones the plain height, so
+            ' a reload keeps the height and a line moved up by a removal takes its own.
             If row("QualificationTitle").ToString.Length > 150 Then
                 grid.RowHeight(rowNumber) = 3 * rowH
             ElseIf row("QualificationTitle").ToString.Length > 75 And row("QualificationTitle").ToString.Length <= 150 Then
                 grid.RowHeight(rowNumber) = 2 * rowH
+            Else
+                grid.RowHeight(rowNumber) = rowH
             End If
             grid.SetText(3, rowNumber, row("QualificationTitle"))
             grid.SetText(4, rowNumber, row("NQFField"))
@@ -121,8 +124,8 @@ Public Class frmOccQ
 
     Private Sub txtRow_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRow.TextChanged
         Dim rowNumber As Integer = 0
-        ' The value only needs to pass an integer conversion; the result is discarded and this
-        ' local hides the field of the same name.
+        ' The value only needs to pass an integer conversion, and text that fails it is cleared;
+        ' the result is discarded and this local hides the field of the same name.
         txtRow.Text = txtRow.Text.Replace(".", "")
         If Trim(txtRow.Text) = "" Or txtRow.Text.IndexOf("0") = 0 Then
             txtRow.Text = ""
@@ -131,6 +134,7 @@ Public Class frmOccQ
                 rowNumber = Trim(txtRow.Text)
             Catch ex As Exception
                 ShowMessage("Only numbers can be entered.", "User Message")
+                txtRow.Clear()
             End Try
         End If
 
@@ -181,6 +185,8 @@ Public Class frmOccQ
                 grid.RowHeight(rowNumber) = 3 * rowH
             ElseIf row("QualificationTitle").ToString.Length > 75 And row("QualificationTitle").ToString.Length <= 150 Then
                 grid.RowHeight(rowNumber) = 2 * rowH
+            Else
+                grid.RowHeight(rowNumber) = rowH
             End If
             grid.SetText(3, rowNumber, row("QualificationTitle").ToString)
             grid.SetText(4, rowNumber, row("NQFField").ToString)
@@ -233,17 +239,16 @@ Public Class frmOccQ
         Me.Cursor = Cursors.WaitCursor
         SaveQualificationEnrolled()
         Me.Cursor = Cursors.Default
-        cmdSave.BackColor = cmdMainMenu.BackColor
     End Sub
 
     Private Sub SaveQualificationEnrolled()
         Dim id As String
         Dim total As String
         Dim c As Integer
+        Dim inserts As New List(Of String)
 
-        ' The campus's rows are all deleted and then rewritten from the grid, so the grid becomes
-        ' the full record.
-        ExecuteNonResultQuery("DELETE * FROM tbl_QualificationEnrolment WHERE CampusEMISNumber = " & gCampusEMIS & " and CollegeEMISNumber = " & gCollegeEMIS)
+        ' Once every line has its total, the campus's rows are all deleted and then rewritten from
+        ' the grid, so the grid becomes the full record.
 
         For c = 3 To 54
             id = ""
@@ -254,17 +259,22 @@ Public Class frmOccQ
             If id <> "" Then
                 grid.Col = 6
                 total = grid.Value.ToString
-                If total <> "" Then
-                    ExecuteNonResultQuery("INSERT INTO tbl_QualificationEnrolment(CollegeEMISNumber,CampusEmisNumber,QualificationID,Total,Surveyyear)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & CInt(id) & "," & CInt(total) & "," & gYear & ")")
+                If Integer.TryParse(total, Nothing) Then
+                    inserts.Add("INSERT INTO tbl_QualificationEnrolment(CollegeEMISNumber,CampusEmisNumber,QualificationID,Total,Surveyyear)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & CInt(id) & "," & CInt(total) & "," & gYear & ")")
                 Else
-                    ' A line with an ID but no total ends the save here, without reloading the
-                    ' grid.
+                    ' A line with an ID but no total ends the save here, before anything is
+                    ' deleted and without reloading the grid.
                     ShowMessage("Please enter Enrolment Total(s) before saving.", "User Message")
                     Exit Sub
                 End If
 
             End If
         Next
+        ExecuteNonResultQuery("DELETE * FROM tbl_QualificationEnrolment WHERE CampusEMISNumber = " & gCampusEMIS & " and CollegeEMISNumber = " & gCollegeEMIS)
+        For Each insert As String In inserts
+            ExecuteNonResultQuery(insert)
+        Next
+        cmdSave.BackColor = cmdMainMenu.BackColor
         ' Reloading closes any gaps left by removed lines and resets rowNumber.
         LoadData()
     End Sub
@@ -302,9 +312,9 @@ Public Class frmOccQ
         grid.SetText(6, intRow + 2, "")
 
         txtRow.Clear()
+        cmdSave.BackColor = Color.Yellow
         ' Saving reloads the grid, which shifts the remaining lines up to fill the cleared one.
         SaveQualificationEnrolled()
-        cmdSave.BackColor = Color.Yellow
     End Sub
 
     Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click

@@ -180,8 +180,8 @@ Public Class frmStudenRegistration3
 
                 tmpValue = grid.Value.ToString
 
-                'only save if there is a value
-                If tmpValue = "" Or tmpValue = "0" Then
+                'only save if there is a value, and a whole number that CInt can convert
+                If tmpValue = "" Or tmpValue = "0" Or Not Integer.TryParse(tmpValue, Nothing) Then
                 Else
                     ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)" & _
                                             "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & grid_row & "," & tmpRaceCD & "," & tmpGenderCD & ", 5," & gYear & "," & CInt(tmpValue) & ")")

@@ -484,9 +484,10 @@ Public Class frmStudentEnrolment
                     result.AddCellSpan(2, i + 8, 17, 1)
                 Case 2
                     result.set_RowHeight(i + 8, 20)
+                    result.Row = i + 8
                     result.TypeEditMultiLine = True
                 Case Else
-                    result.Row = i
+                    result.Row = i + 8
                     result.TypeHAlign = FPSpread.TypeHAlignConstants.TypeHAlignLeft
             End Select
 

@@ -44,8 +44,8 @@ Public Class frmStudentInfo
     ''' <summary>
     ''' Saving replaces the whole sheet: every row for this college, campus, survey year and
     ''' OccLevel 2 is deleted, then one row is inserted per non-empty, non-zero cell. A blank or
-    ''' zero cell is stored as no row at all. A non-numeric cell makes CInt throw after the delete
-    ''' has run, leaving only the rows inserted up to that cell.
+    ''' zero cell is stored as no row at all, and so is a cell that is not a whole number, which
+    ''' CInt could not convert.
     ''' </summary>
     Private Sub SaveLearnerInformation()
         Dim isql As String()
@@ -85,7 +85,7 @@ Public Class frmStudentInfo
                 grid.Col = Col
                 grid.Row = row
                 txt = grid.Value.ToString
-                If txt = "" Or txt = "0" Then GoTo nexttbl
+                If txt = "" Or txt = "0" Or Not Integer.TryParse(txt, Nothing) Then GoTo nexttbl
                 isql = New String(14) {}
                 isql(0) = "Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES("
                 isql(1) = gCollegeEMIS

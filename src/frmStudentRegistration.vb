@@ -116,8 +116,9 @@ Public Class frmStudentRegistration
                 grid.Col = iCol
                 grid.Row = iRow
                 strDisplay = grid.Value.ToString
-                ' Blank and zero cells insert nothing, so they reload as empty cells.
-                If strDisplay = "" Or strDisplay = "0" Then
+                ' Blank and zero cells insert nothing, so they reload as empty cells, and so does a
+                ' cell that is not a whole number, which CInt could not convert.
+                If strDisplay = "" Or strDisplay = "0" Or Not Integer.TryParse(strDisplay, Nothing) Then
                 Else
                     ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & newiRow & "," & race & "," & gender & ", 3," & gYear & "," & CInt(strDisplay) & ")")
                 End If

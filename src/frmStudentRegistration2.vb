@@ -144,9 +144,9 @@ Public Class frmStudentRegistration2
                 grid.Col = colInt
                 grid.Row = rowInt
                 tmpStr = grid.Value.ToString
-                ' Blank and zero cells get no row; CInt raises an error on any other text that is
-                ' not a number.
-                If tmpStr = "" Or tmpStr = "0" Then
+                ' Blank and zero cells get no row, and nor does text that is not a whole number,
+                ' which CInt could not convert.
+                If tmpStr = "" Or tmpStr = "0" Or Not Integer.TryParse(tmpStr, Nothing) Then
                 Else
                     ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & organisingfield & "," & race & "," & gender & ", 4," & gYear & "," & CInt(tmpStr) & ")")
                 End If

@@ -180,8 +180,9 @@ Public Class frmStudentRegistration4
                 grid.Col = Irow
                 grid.Row = Col
                 LDelete = grid.Value.ToString
-                ' Empty and "0" cells are not stored.
-                If LDelete = "" Or LDelete = "0" Then
+                ' Empty and "0" cells are not stored, nor is text that is not a whole number, as in
+                ' Save191.
+                If LDelete = "" Or LDelete = "0" Or Not Integer.TryParse(LDelete, Nothing) Then
                 Else
                     ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & rc & "," & NLevel & "," & gc & ", 6," & gYear & "," & CInt(LDelete) & ")")
                 End If

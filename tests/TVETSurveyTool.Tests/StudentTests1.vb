@@ -84,6 +84,16 @@ Public Class StudentTests1
                 page.cmdRemove.PerformClick()
                 Assert.Equal({"3.1.1,60010,Hairdresser,11,4,8", "3.1.2,,,,,"}, {line(3), line(4)})
                 Assert.Equal("60010,8", Stored("select QualificationID, Total from tbl_QualificationEnrolment"))
+                Assert.NotEqual(Color.Yellow, page.cmdSave.BackColor)
+                ' Letters in the line box are refused, and a line without a total stops a save
+                ' before anything is deleted.
+                page.txtRow.Text = "x"
+                page.cmdRemove.PerformClick()
+                TypeInto(page.grid, 6, 3, "")
+                page.cmdSave.PerformClick()
+                Assert.Equal({"Only numbers can be entered.", "Please enter a grid line number between 1 and 20 to remove.", "Please enter Enrolment Total(s) before saving."}, Messages)
+                Assert.Equal("60010,8", Stored("select QualificationID, Total from tbl_QualificationEnrolment"))
+                Assert.Equal(Color.Yellow, page.cmdSave.BackColor)
             End Sub)
     End Sub
 
@@ -94,27 +104,33 @@ Public Class StudentTests1
                 ChosenSite()
                 ExecuteNonResultQuery("insert into lst_Qualifications(NQFID, QualificationTitle, NQFField, NQFLevel)VALUES(?, ?, ?, ?)", 1, New String("a"c, 100), "1", "2")
                 ExecuteNonResultQuery("insert into lst_Qualifications(NQFID, QualificationTitle, NQFField, NQFLevel)VALUES(?, ?, ?, ?)", 2, New String("b"c, 151), "1", "2")
+                ExecuteNonResultQuery("insert into lst_Qualifications(NQFID, QualificationTitle, NQFField, NQFLevel)VALUES(?, ?, ?, ?)", 3, "c", "1", "2")
                 Forms.frmMainMenu.Show()
                 Forms.frmMainMenu.cmdOccQ.PerformClick()
                 Dim page As frmOccQ = OpenForm(Of frmOccQ)()
-                For Each item As Integer In {0, 1}
+                For Each item As Integer In {0, 1, 2}
                     page.cboSelect.SelectedIndex = item
                     page.cmdOK.PerformClick()
                 Next
                 For Each total As String In {"6", "7"}
                     TypeInto(page.grid, 6, 3, total)
                     TypeInto(page.grid, 6, 4, total)
+                    TypeInto(page.grid, 6, 5, total)
                     page.cmdSave.PerformClick()
                 Next
                 Dim plain As Double = page.grid.RowHeight(5)
                 Assert.Equal({2 * plain, 3 * plain}, {page.grid.RowHeight(3), page.grid.RowHeight(4)})
+                ' Removing the first line moves the short title up to a row of its own height.
+                page.txtRow.Text = "1"
+                page.cmdRemove.PerformClick()
+                Assert.Equal({3 * plain, plain}, {page.grid.RowHeight(3), page.grid.RowHeight(4)})
             End Sub)
     End Sub
 
     ''' <summary>
     ''' Occupational levels 1 to 6 (and Report 191 N1-N3 on the level 6 page), page after page with
-    ''' Next: on each a count is kept and one cleared before the second save; then each page is
-    ''' opened again with Previous and Next.
+    ''' Next: on each a count is kept, one cleared before the second save and one too long for a
+    ''' whole number is not stored; then each page is opened again with Previous and Next.
     ''' </summary>
     <Fact>
     Public Sub OccupationalLevelCountsComeBackAndClearedCountsAreGone()
@@ -128,6 +144,7 @@ Public Class StudentTests1
                     Dim grid = Part(Of AxFPSpread.AxvaSpread)("grid")
                     TypeInto(grid, 2 + level, 3 + level, CStr(10 * level))
                     TypeInto(grid, 12, 15, "1")
+                    TypeInto(grid, 12, 14, "99999999999")
                     If level = 6 Then TypeInto(grid, 12, 24, "66") : TypeInto(grid, 3, 22, "2")
                     Part(Of Button)("cmdSave").PerformClick()
                     TypeInto(grid, 12, 15, "")
@@ -142,7 +159,7 @@ Public Class StudentTests1
                     Part(Of Button)(If(level > now, "cmdNext", "cmdPrevious")).PerformClick()
                     now = level
                     Dim grid = Part(Of AxFPSpread.AxvaSpread)("grid")
-                    Assert.Equal({CStr(10 * level), ""}, {GetSpreadCellValue(grid, 2 + level, 3 + level), GetSpreadCellValue(grid, 12, 15)})
+                    Assert.Equal({CStr(10 * level), "", ""}, {GetSpreadCellValue(grid, 2 + level, 3 + level), GetSpreadCellValue(grid, 12, 15), GetSpreadCellValue(grid, 12, 14)})
                     If level = 6 Then Assert.Equal({"66", ""}, {GetSpreadCellValue(grid, 12, 24), GetSpreadCellValue(grid, 3, 22)})
                 Next
                 Assert.IsType(Of frmLearnerInformation)(OpenForm(Of Form)())
