@@ -50,7 +50,7 @@ Public Class frmLearnerInformation
 
         ExecuteNonResultQuery("Delete * from tbl_StudentPopulationGroupOcc where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and Occlevel = 1 and surveyyear = " & gYear)
 
-        Dim intCol, intRow, intGender, intOrgField, intRace, intGridCol As Integer
+        Dim intRow, intGender, intOrgField, intRace, intGridCol As Integer
         Dim strData As String
         intGridCol = 0
         intRow = 0
@@ -58,11 +58,10 @@ Public Class frmLearnerInformation
         intOrgField = 0
         intRace = 0
         intGender = 0
-        intCol = 0
         ' Grid rows 4 to 15 map to OrganisingFieldCD 1 to 12, so row 4 is field 1 and row 15 is
         ' field 12.
         For intRow = 4 To 15
-            intCol = intRow - 3
+            intOrgField = intRow - 3
 
             ' Columns 3 to 12 come in pairs, one pair per RaceCD 1 to 5. The odd column is
             ' GenderCD 1 and the even column is GenderCD 2, so column 8 is race 3, gender 2.
@@ -97,7 +96,7 @@ Public Class frmLearnerInformation
 
                 ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc" & _
                                         "(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)" & _
-                                        "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & intCol & "," & intRace & "," & intGender & ", 1," & gYear & "," & CInt(strData) & ")")
+                                        "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & intOrgField & "," & intRace & "," & intGender & ", 1," & gYear & "," & CInt(strData) & ")")
 NextCol:
             Next
         Next
@@ -119,7 +118,7 @@ NextCol:
 
         Dim dtLearners As DataTable
         Dim dr As DataRow
-        Dim intCol, intColour As Integer
+        Dim intRow, intCol As Integer
 
         ' Clearing first keeps cells with no stored row blank instead of showing old values.
         grid.ClearRange(3, 4, 12, 15, True)
@@ -130,29 +129,29 @@ NextCol:
         dtLearners = ExecuteResultQuery(strSQL)
         For Each dr In dtLearners.Rows
 
-            intCol = CInt(dr.Item(("OrganisingFieldCD")).ToString) + 3
-            intColour = 0
+            intRow = CInt(dr.Item(("OrganisingFieldCD")).ToString) + 3
+            intCol = 0
 
             Select Case CInt(dr.Item("racecd"))
                 Case 1
-                    If dr.Item("gendercd") = 1 Then intColour = 3
-                    If dr.Item("gendercd") = 2 Then intColour = 4
+                    If dr.Item("gendercd") = 1 Then intCol = 3
+                    If dr.Item("gendercd") = 2 Then intCol = 4
                 Case 2
-                    If dr.Item("gendercd") = 1 Then intColour = 5
-                    If dr.Item("gendercd") = 2 Then intColour = 6
+                    If dr.Item("gendercd") = 1 Then intCol = 5
+                    If dr.Item("gendercd") = 2 Then intCol = 6
                 Case 3
-                    If dr.Item("gendercd") = 1 Then intColour = 7
-                    If dr.Item("gendercd") = 2 Then intColour = 8
+                    If dr.Item("gendercd") = 1 Then intCol = 7
+                    If dr.Item("gendercd") = 2 Then intCol = 8
                 Case 4
-                    If dr.Item("gendercd") = 1 Then intColour = 9
-                    If dr.Item("gendercd") = 2 Then intColour = 10
+                    If dr.Item("gendercd") = 1 Then intCol = 9
+                    If dr.Item("gendercd") = 2 Then intCol = 10
                 Case 5
-                    If dr.Item("gendercd") = 1 Then intColour = 11
-                    If dr.Item("gendercd") = 2 Then intColour = 12
+                    If dr.Item("gendercd") = 1 Then intCol = 11
+                    If dr.Item("gendercd") = 2 Then intCol = 12
             End Select
 
             ' SetText takes the column first and then the row.
-            grid.SetText(intColour, intCol, dr.Item("quantity").ToString)
+            grid.SetText(intCol, intRow, dr.Item("quantity").ToString)
 
         Next
 

@@ -40,7 +40,7 @@ Public Class frmLearnerInformationn
         grid.ClearRange(3, 26, 12, 31, True)
 
         Dim tblEnrolments As DataTable
-        Dim intCell As Integer = 0
+        Dim intRow As Integer = 0
         Dim intCol As Integer = 0
         tblEnrolments = ExecuteResultQuery("Select * from tbl_StudentPopulationGroup191 where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear & " and Nlevel >= 4")
 
@@ -48,11 +48,11 @@ Public Class frmLearnerInformationn
             ' Inverse of the Save191 mapping: row is VocationalFieldCD plus 3, 14 or 25 for NLevel
             ' 4, 5 or 6.
             If CInt(oRow.Item("NLevel")) = 4 Then
-                intCell = CInt(oRow.Item("VocationalFieldCD")) + 3
+                intRow = CInt(oRow.Item("VocationalFieldCD")) + 3
             ElseIf CInt(oRow.Item("NLevel")) = 5 Then
-                intCell = CInt(oRow.Item("VocationalFieldCD")) + 14
+                intRow = CInt(oRow.Item("VocationalFieldCD")) + 14
             ElseIf CInt(oRow.Item("NLevel")) = 6 Then
-                intCell = CInt(oRow.Item("VocationalFieldCD")) + 25
+                intRow = CInt(oRow.Item("VocationalFieldCD")) + 25
             End If
 
             ' Column is 1 + 2 x RaceCD for GenderCD 1 and one more for GenderCD 2, e.g. race 4,
@@ -94,80 +94,80 @@ Public Class frmLearnerInformationn
                         intCol = 12
                     End If
             End Select
-            grid.SetText(intCol, intCell, oRow.Item("quantity").ToString)
+            grid.SetText(intCol, intRow, oRow.Item("quantity").ToString)
         Next
 
     End Sub
     Private Sub Save191()
         Dim sQuantity As String
-        Dim iNLevel, iRow, iColumn, iVoccd, iGendercd, iState, iQuantity As Integer
+        Dim iNLevel, iColumn, iRacecd, iVoccd, iGendercd, iRow, iQuantity As Integer
 
         ' Every saved row for this college, campus and year at NLevel 4 and up is removed first,
         ' so cells cleared in the grid do not survive; the key set matches the query in Get191.
         ExecuteNonResultQuery("Delete * from tbl_StudentPopulationGroup191 where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear & " and Nlevel >= 4")
 
-        iState = 0
         iRow = 0
+        iColumn = 0
         iNLevel = 0
         iGendercd = 0
         iVoccd = 0
-        iColumn = 0
+        iRacecd = 0
         sQuantity = ""
 
         ' Grid rows 4-9, 15-20 and 26-31 hold NLevel 4, 5 and 6; the row minus 3, 14 or 25 gives
         ' VocationalFieldCD, e.g. row 16 is level 5, field 2. Other rows get NLevel 0 and are
         ' skipped.
-        For iState = 4 To 31
-            Select Case iState
+        For iRow = 4 To 31
+            Select Case iRow
                 Case 4 To 9
                     iNLevel = 4
-                    iVoccd = iState - 3
+                    iVoccd = iRow - 3
                 Case 15 To 20
                     iNLevel = 5
-                    iVoccd = iState - 14
+                    iVoccd = iRow - 14
                 Case 26 To 31
                     iNLevel = 6
-                    iVoccd = iState - 25
+                    iVoccd = iRow - 25
                 Case Else
                     iNLevel = 0
             End Select
 
-            ' Despite its name, iRow is the grid column: columns 3-12 pair RaceCD 1-5 with
-            ' GenderCD 1 then 2, e.g. column 8 is race 3, gender 2.
-            For iRow = 3 To 12
-                Select Case iRow
+            ' Columns 3-12 pair RaceCD 1-5 with GenderCD 1 then 2, e.g. column 8 is race 3,
+            ' gender 2.
+            For iColumn = 3 To 12
+                Select Case iColumn
                     Case 3 To 4
-                        iColumn = 1
-                        If iRow = 3 Then
+                        iRacecd = 1
+                        If iColumn = 3 Then
                             iGendercd = 1
                         Else
                             iGendercd = 2
                         End If
 
                     Case 5 To 6
-                        iColumn = 2
-                        If iRow = 5 Then
+                        iRacecd = 2
+                        If iColumn = 5 Then
                             iGendercd = 1
                         Else
                             iGendercd = 2
                         End If
                     Case 7 To 8
-                        iColumn = 3
-                        If iRow = 7 Then
+                        iRacecd = 3
+                        If iColumn = 7 Then
                             iGendercd = 1
                         Else
                             iGendercd = 2
                         End If
                     Case 9 To 10
-                        iColumn = 4
-                        If iRow = 9 Then
+                        iRacecd = 4
+                        If iColumn = 9 Then
                             iGendercd = 1
                         Else
                             iGendercd = 2
                         End If
                     Case 11 To 12
-                        iColumn = 5
-                        If iRow = 11 Then
+                        iRacecd = 5
+                        If iColumn = 11 Then
                             iGendercd = 1
                         Else
                             iGendercd = 2
@@ -175,8 +175,8 @@ Public Class frmLearnerInformationn
                 End Select
 
                 If iNLevel <> 0 Then
-                    grid.Row = iState
-                    grid.Col = iRow
+                    grid.Row = iRow
+                    grid.Col = iColumn
                     sQuantity = grid.Value.ToString
 
                     iQuantity = 0
@@ -185,7 +185,7 @@ Public Class frmLearnerInformationn
                     Integer.TryParse(sQuantity, iQuantity)
 
                     If iQuantity <> 0 Then
-                        ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroup191(CollegeEmisNumber,CampusEmisnumber,NLevel,VocationalFieldCD,RaceCD,GenderCD,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & iNLevel & "," & iVoccd & "," & iColumn & "," & iGendercd & "," & gYear & "," & iQuantity & ")")
+                        ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroup191(CollegeEmisNumber,CampusEmisnumber,NLevel,VocationalFieldCD,RaceCD,GenderCD,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & iNLevel & "," & iVoccd & "," & iRacecd & "," & iGendercd & "," & gYear & "," & iQuantity & ")")
                     End If
                 End If
 

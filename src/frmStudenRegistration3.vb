@@ -122,8 +122,7 @@ Public Class frmStudenRegistration3
         Dim tmpGenderCD As Integer
         Dim tmpRaceCD As Integer
 
-        Dim grid_row As Integer
-        Dim grid_col As Integer
+        Dim tmpFieldCD As Integer
 
 
         ' now delete all information for this year before saving
@@ -136,15 +135,14 @@ Public Class frmStudenRegistration3
         tmpGenderCD = 0
         tmpRaceCD = 0
         textRowNumber = 0
-        grid_col = 0
-        grid_row = 0
+        tmpFieldCD = 0
 
         ' start saving from grid
         For textRowNumber = 4 To 15
 
             ' This is the inverse of the load mapping: grid row 4 is field code 1 and row 15 is
             ' field code 12.
-            grid_row = textRowNumber - 3
+            tmpFieldCD = textRowNumber - 3
 
             ' Columns run in race pairs, male then female, so column 7 is race 3 gender 1 and
             ' column 12 is race 5 gender 2. This must mirror GetLearnerInformation.
@@ -184,7 +182,7 @@ Public Class frmStudenRegistration3
                 If tmpValue = "" Or tmpValue = "0" Or Not Integer.TryParse(tmpValue, Nothing) Then
                 Else
                     ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)" & _
-                                            "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & grid_row & "," & tmpRaceCD & "," & tmpGenderCD & ", 5," & gYear & "," & CInt(tmpValue) & ")")
+                                            "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & tmpFieldCD & "," & tmpRaceCD & "," & tmpGenderCD & ", 5," & gYear & "," & CInt(tmpValue) & ")")
                 End If
 
             Next

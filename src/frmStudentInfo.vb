@@ -135,7 +135,7 @@ nexttbl:
 
             ' This reverses the save mapping, so row = OrganisingFieldCD + 3. A race outside 1 to
             ' 5 or a gender outside 1 to 2 leaves col at 0.
-            Dim OrgfieldCD = CInt(rv.Item("OrganisingFieldCD").ToString) + 3
+            Dim row = CInt(rv.Item("OrganisingFieldCD").ToString) + 3
             Dim col = 0
             Select Case CInt(rv.Item("racecd"))
                 Case 1
@@ -154,7 +154,7 @@ nexttbl:
                     If rv.Item("gendercd") = 1 Then col = 11
                     If rv.Item("gendercd") = 2 Then col = 12
             End Select
-            grid.SetText(col, OrgfieldCD, rv.Item("quantity").ToString)
+            grid.SetText(col, row, rv.Item("quantity").ToString)
 
         Next
     End Sub

@@ -87,12 +87,11 @@ Public Class frmStudentRegistration
         Dim strDisplay As String = ""
         Dim gender As Integer = 0
         Dim race As Integer = 0
-        Dim newiRow As Integer = 0
-        Dim newiCol As Integer = 0
+        Dim organisingField As Integer = 0
 
         For iRow = 4 To 15
             ' Reverses the load mapping, so row 8 saves as field 5.
-            newiRow = iRow - 3
+            organisingField = iRow - 3
             For iCol = 3 To 12
                 ' This column layout must stay in step with GetLearnerInformation.
                 Select Case iCol
@@ -120,7 +119,7 @@ Public Class frmStudentRegistration
                 ' cell that is not a whole number, which CInt could not convert.
                 If strDisplay = "" Or strDisplay = "0" Or Not Integer.TryParse(strDisplay, Nothing) Then
                 Else
-                    ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & newiRow & "," & race & "," & gender & ", 3," & gYear & "," & CInt(strDisplay) & ")")
+                    ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & organisingField & "," & race & "," & gender & ", 3," & gYear & "," & CInt(strDisplay) & ")")
                 End If
             Next iCol
         Next iRow

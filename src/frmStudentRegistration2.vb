@@ -72,29 +72,29 @@ Public Class frmStudentRegistration2
         table = ExecuteResultQuery("Select * from tbl_StudentPopulationGroupOcc where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and Occlevel = 4 and surveyyear = " & gYear)
 
         For Each Row In table.Rows
-            ' Field code plus 3 gives the column, e.g. field 1 goes to column 4.
-            dyncol = CInt(Row("OrganisingFieldCD").ToString) + 3
-            dynrow = 0
-            ' Races 1 to 5 with genders 1 and 2 fill rows 3 to 12, e.g. race 2, gender 2 is row 6;
-            ' other codes leave the row at 0.
+            ' Field code plus 3 gives the row, e.g. field 1 goes to row 4.
+            dynrow = CInt(Row("OrganisingFieldCD").ToString) + 3
+            dyncol = 0
+            ' Races 1 to 5 with genders 1 and 2 fill columns 3 to 12, e.g. race 2, gender 2 is
+            ' column 6; other codes leave the column at 0.
             Select Case CInt(Row("racecd"))
                 Case 1
-                    If Row("gendercd") = 1 Then dynrow = 3
-                    If Row("gendercd") = 2 Then dynrow = 4
+                    If Row("gendercd") = 1 Then dyncol = 3
+                    If Row("gendercd") = 2 Then dyncol = 4
                 Case 2
-                    If Row("gendercd") = 1 Then dynrow = 5
-                    If Row("gendercd") = 2 Then dynrow = 6
+                    If Row("gendercd") = 1 Then dyncol = 5
+                    If Row("gendercd") = 2 Then dyncol = 6
                 Case 3
-                    If Row("gendercd") = 1 Then dynrow = 7
-                    If Row("gendercd") = 2 Then dynrow = 8
+                    If Row("gendercd") = 1 Then dyncol = 7
+                    If Row("gendercd") = 2 Then dyncol = 8
                 Case 4
-                    If Row("gendercd") = 1 Then dynrow = 9
-                    If Row("gendercd") = 2 Then dynrow = 10
+                    If Row("gendercd") = 1 Then dyncol = 9
+                    If Row("gendercd") = 2 Then dyncol = 10
                 Case 5
-                    If Row("gendercd") = 1 Then dynrow = 11
-                    If Row("gendercd") = 2 Then dynrow = 12
+                    If Row("gendercd") = 1 Then dyncol = 11
+                    If Row("gendercd") = 2 Then dyncol = 12
             End Select
-            grid.SetText(dynrow, dyncol, Row("quantity").ToString)
+            grid.SetText(dyncol, dynrow, Row("quantity").ToString)
         Next
 
     End Sub

@@ -85,38 +85,36 @@ Public Class frmStudentRegistration4
         ' Read back all values
         Dim DR As DataRow
         Dim dt As DataTable
-        Dim rc As Integer
-        Dim cc As Integer
         Dim Irow As Integer
         Dim icol As Integer
         grid.ClearRange(3, 4, 12, 15, True)
         dt = ExecuteResultQuery("Select * from tbl_StudentPopulationGroupOcc where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and Occlevel = 6 and surveyyear = " & gYear)
         For Each DR In dt.Rows
             ' Cycle through the database results.. and use the Indexes...
-            rc = CInt(DR.Item("OrganisingFieldCD").ToString()) + 3
-            cc = 0
+            Irow = CInt(DR.Item("OrganisingFieldCD").ToString()) + 3
+            icol = 0
 
             ' Row 1
             Select Case CInt(DR.Item("racecd"))
                 ' Column = 1 + 2 × race + (gender − 1). For example, race 3 female gives 1 + 6 + 1
                 ' = 8.
                 Case 1
-                    If DR.Item("gendercd") = 1 Then cc = 3
-                    If DR.Item("gendercd") = 2 Then cc = 4
+                    If DR.Item("gendercd") = 1 Then icol = 3
+                    If DR.Item("gendercd") = 2 Then icol = 4
                 Case 2
-                    If DR.Item("gendercd") = 1 Then cc = 5
-                    If DR.Item("gendercd") = 2 Then cc = 6
+                    If DR.Item("gendercd") = 1 Then icol = 5
+                    If DR.Item("gendercd") = 2 Then icol = 6
                 Case 3
-                    If DR.Item("gendercd") = 1 Then cc = 7
-                    If DR.Item("gendercd") = 2 Then cc = 8
+                    If DR.Item("gendercd") = 1 Then icol = 7
+                    If DR.Item("gendercd") = 2 Then icol = 8
                 Case 4
-                    If DR.Item("gendercd") = 1 Then cc = 9
-                    If DR.Item("gendercd") = 2 Then cc = 10
+                    If DR.Item("gendercd") = 1 Then icol = 9
+                    If DR.Item("gendercd") = 2 Then icol = 10
                 Case 5
-                    If DR.Item("gendercd") = 1 Then cc = 11
-                    If DR.Item("gendercd") = 2 Then cc = 12
+                    If DR.Item("gendercd") = 1 Then icol = 11
+                    If DR.Item("gendercd") = 2 Then icol = 12
             End Select
-            grid.SetText(cc, rc, DR.Item("quantity").ToString())
+            grid.SetText(icol, Irow, DR.Item("quantity").ToString())
         Next
     End Sub
 
@@ -125,66 +123,60 @@ Public Class frmStudentRegistration4
     ''' </summary>
     Private Sub SaveLearnerInformation()
         ' Save all the values to the Table
-        Dim rc As Integer           ' Race {Row}
-        Dim LDelete As String
-        Dim gc As Integer           ' Gender {Col}
-        Dim Vocfld As Integer
-        Dim NLevel As Integer
+        Dim organisingField As Integer
+        Dim cellText As String
+        Dim gender As Integer
+        Dim race As Integer
         Dim Irow As Integer
-        Dim Col As Integer
         Dim Icol As Integer
 
         ' Delete all records for that year
         ExecuteNonResultQuery("Delete * from tbl_StudentPopulationGroupOcc where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and Occlevel = 6 and surveyyear = " & gYear)
         Irow = 0
-        Col = 0
-        LDelete = ""
+        cellText = ""
         icol = 0
-        Vocfld = 0
-        gc = 0
-        rc = 0
+        gender = 0
+        organisingField = 0
 
         ' First Row in grid grid = 4
-        For Col = 4 To 15
+        For Irow = 4 To 15
 
-            ' Here Col walks grid rows and Irow walks grid columns. rc is the organising field 1
-            ' to 12.
-            rc = Col - 3
-            For Irow = 3 To 12
+            ' Grid rows 4 to 15 hold organising fields 1 to 12.
+            organisingField = Irow - 3
+            For Icol = 3 To 12
 
                 ' Even column offsets are male (1) and odd offsets are female (2).
-                Select Case Irow - 3
+                Select Case Icol - 3
                     Case 0, 2, 4, 6, 8
-                        gc = 1
+                        gender = 1
                         ' Male
                     Case 1, 3, 5, 7, 9
-                        gc = 2
+                        gender = 2
                         ' Female
                 End Select
 
-                ' NLevel holds the race code 1 to 5 here and is written to RaceCD.
-                Select Case Irow - 3
+                Select Case Icol - 3
                     Case 0, 1         '   African
-                        NLevel = 1
+                        race = 1
                     Case 2, 3         '   coloured
-                        NLevel = 2
+                        race = 2
                     Case 4, 5         '   indian
-                        NLevel = 3
+                        race = 3
                     Case 6, 7         '   white
-                        NLevel = 4
+                        race = 4
                     Case 8, 9         '   other
-                        NLevel = 5
+                        race = 5
 
                 End Select
                 ' Row and Col must both be set before Value reads the intended cell.
-                grid.Col = Irow
-                grid.Row = Col
-                LDelete = grid.Value.ToString
+                grid.Col = Icol
+                grid.Row = Irow
+                cellText = grid.Value.ToString
                 ' Empty and "0" cells are not stored, nor is text that is not a whole number, as in
                 ' Save191.
-                If LDelete = "" Or LDelete = "0" Or Not Integer.TryParse(LDelete, Nothing) Then
+                If cellText = "" Or cellText = "0" Or Not Integer.TryParse(cellText, Nothing) Then
                 Else
-                    ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & rc & "," & NLevel & "," & gc & ", 6," & gYear & "," & CInt(LDelete) & ")")
+                    ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupOcc(CollegeEmisNumber,CampusEmisnumber,OrganisingFieldCD,RaceCD,GenderCD,OccLevel,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & organisingField & "," & race & "," & gender & ", 6," & gYear & "," & CInt(cellText) & ")")
                 End If
             Next
         Next
@@ -195,87 +187,83 @@ Public Class frmStudentRegistration4
     ''' </summary>
     Private Sub Save191()
         ' Save all the values to the Table
-        Dim rc As Integer
-        Dim LDelete As String
-        Dim gc As Integer
-        Dim Vocfld As Integer
+        Dim vocationalField As Integer
+        Dim cellText As String
+        Dim gender As Integer
         Dim NLevel As Integer
+        Dim race As Integer
         Dim Irow As Integer
-        Dim Icol As Integer
         Dim Col As Integer
-        Dim LValue As Integer
         ' Delete all records for that year
         ExecuteNonResultQuery("Delete * from tbl_StudentPopulationGroup191 where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear & " and Nlevel < 4")
 
         Irow = 0
         Col = 0
-        Vocfld = 0
-        gc = 0
+        NLevel = 0
+        gender = 0
         Irow = 0
-        rc = 0
-        LDelete = ""
-        ' First Row in grid = 4
+        vocationalField = 0
+        cellText = ""
+        ' First Row in grid = 22
         For Col = 3 To 12
             For Irow = 22 To 24
                 ' Row 22 gives 1 and row 24 gives 3. Get191 maps that value back to the row
                 ' through NLevel.
-                rc = Irow - 21
-                Vocfld = Irow - 21         ' 21 = row 22...
+                vocationalField = Irow - 21
+                NLevel = Irow - 21         ' 21 = row 22...
 
                 Select Case Col - 3
                     Case 0, 2, 4, 6, 8
-                        gc = 1
+                        gender = 1
                         ' Male
                     Case 1, 3, 5, 7, 9
-                        gc = 2
+                        gender = 2
                         ' Female
                 End Select
 
                 Select Case Col - 3
                     Case 0, 1         '   African
-                        NLevel = 1
+                        race = 1
                     Case 2, 3         '   coloured
-                        NLevel = 2
+                        race = 2
                     Case 4, 5         '   indian
-                        NLevel = 3
+                        race = 3
                     Case 6, 7         '   white
-                        NLevel = 4
+                        race = 4
                     Case 8, 9         '   other
-                        NLevel = 5
+                        race = 5
                 End Select
                 grid.Row = Irow
                 grid.Col = Col
-                LDelete = grid.Value.ToString
-                ' Verify that LDelete is a number else CInt(LDelete)=0
+                cellText = grid.Value.ToString
+                ' Verify that cellText is a number else quantity = 0
                 ' =============================================================
 
                 Dim exString As Exception
-                Dim LCInt As Integer = 0
+                Dim quantity As Integer = 0
                 ' Text that CInt cannot convert counts as 0 and is skipped.
                 Try
-                    LCInt = CInt(LDelete)
+                    quantity = CInt(cellText)
                 Catch exString
-                    LCInt = 0
+                    quantity = 0
                 End Try
 
-                If LCInt <> 0 Then
-                    ' Column order matters: Vocfld goes to NLevel, rc to VocationalFieldCD and the
-                    ' race value to RaceCD.
-                    ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroup191(CollegeEmisNumber,CampusEmisnumber,NLevel,VocationalFieldCD,RaceCD,GenderCD,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & Vocfld & "," & rc & "," & NLevel & "," & gc & "," & gYear & "," & LCInt & ")")
+                If quantity <> 0 Then
+                    ' The row gives both NLevel and VocationalFieldCD, 1 to 3.
+                    ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroup191(CollegeEmisNumber,CampusEmisnumber,NLevel,VocationalFieldCD,RaceCD,GenderCD,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & NLevel & "," & vocationalField & "," & race & "," & gender & "," & gYear & "," & quantity & ")")
                 End If
             Next
         Next
     End Sub
     ''' <summary>
-    ''' Loads Nlevel 1 to 3 into rows 22 to 24. Here rc is the column, using the same race and
-    ''' gender layout as GetLearnerInformation.
+    ''' Loads Nlevel 1 to 3 into rows 22 to 24, using the same race and gender column layout as
+    ''' GetLearnerInformation.
     ''' </summary>
     Private Sub Get191()
         ' Get all the Values from the Table
         Dim DR As DataRow
         Dim dt As DataTable
-        Dim rc As Integer = 0
-        Dim vl As Integer = 0
+        Dim col As Integer = 0
         grid.ClearRange(3, 22, 12, 24, True)
         dt = ExecuteResultQuery("Select * from tbl_StudentPopulationGroup191 where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear & " and Nlevel < 4 ")
         For Each DR In dt.Rows
@@ -283,37 +271,37 @@ Public Class frmStudentRegistration4
             ' Race
             Select Case DR.Item("racecd")
                 Case 1
-                    If DR.Item("gendercd") = 1 Then rc = 3
-                    If DR.Item("gendercd") = 2 Then rc = 4
+                    If DR.Item("gendercd") = 1 Then col = 3
+                    If DR.Item("gendercd") = 2 Then col = 4
                 Case 2
-                    If DR.Item("gendercd") = 1 Then rc = 5
-                    If DR.Item("gendercd") = 2 Then rc = 6
+                    If DR.Item("gendercd") = 1 Then col = 5
+                    If DR.Item("gendercd") = 2 Then col = 6
                 Case 3
-                    If DR.Item("gendercd") = 1 Then rc = 7
-                    If DR.Item("gendercd") = 2 Then rc = 8
+                    If DR.Item("gendercd") = 1 Then col = 7
+                    If DR.Item("gendercd") = 2 Then col = 8
                 Case 4
-                    If DR.Item("gendercd") = 1 Then rc = 9
-                    If DR.Item("gendercd") = 2 Then rc = 10
+                    If DR.Item("gendercd") = 1 Then col = 9
+                    If DR.Item("gendercd") = 2 Then col = 10
                 Case 5
-                    If DR.Item("gendercd") = 1 Then rc = 11
-                    If DR.Item("gendercd") = 2 Then rc = 12
+                    If DR.Item("gendercd") = 1 Then col = 11
+                    If DR.Item("gendercd") = 2 Then col = 12
             End Select
             ' NLevel 1, 2 and 3 fill rows 22, 23 and 24. Zero quantities stay blank after the
             ' clear.
             If DR.Item("NLevel") = 1 Then
                 If DR.Item("quantity") = 0 Then
                 Else
-                    grid.SetText(rc, 22, DR.Item("quantity").ToString())
+                    grid.SetText(col, 22, DR.Item("quantity").ToString())
                 End If
             ElseIf DR.Item("NLevel") = 2 Then
                 If DR.Item("quantity") = 0 Then
                 Else
-                    grid.SetText(rc, 23, DR.Item("quantity").ToString())
+                    grid.SetText(col, 23, DR.Item("quantity").ToString())
                 End If
             ElseIf DR.Item("NLevel") = 3 Then
                 If DR.Item("quantity") = 0 Then
                 Else
-                    grid.SetText(rc, 24, DR.Item("quantity").ToString())
+                    grid.SetText(col, 24, DR.Item("quantity").ToString())
                 End If
             End If
         Next
