@@ -71,10 +71,10 @@ Public Class frmAnnexure
         ' update table with non zero values
         Dim rowNo As Integer = 0
         Dim sql(6) As String
-        Dim strQualification As String = ""
+        Dim strFemale As String = ""
         Dim strMale As String = ""
-        Dim moneM As Integer = 0
-        Dim moneF As Integer = 0
+        Dim maleQuantity As Integer = 0
+        Dim femaleQuantity As Integer = 0
         Dim mCountry As Integer = 0
         Dim fCountry As Integer = 0
         ' Only codes below 61 are deleted, so rows with CountryCD 61 and above are left untouched.
@@ -88,23 +88,23 @@ Public Class frmAnnexure
         sql(5) = gYear
         sql(6) = " and CountryCD < 61"
         ExecuteNonResultQuery(String.Concat(sql))
-        strQualification = ""
+        strFemale = ""
         strMale = ""
         mCountry = 0
         fCountry = 0
-        moneM = 0
-        moneF = 0
+        maleQuantity = 0
+        femaleQuantity = 0
         For rowNo = 4 To 33
             grid.Row = rowNo
             grid.Col = 2
             strMale = grid.Value.ToString
             ' TryParse sets the result to 0 when parsing fails, so blank or non-numeric cells
             ' count as zero and are not saved.
-            Integer.TryParse(strMale, moneM)
+            Integer.TryParse(strMale, maleQuantity)
             grid.Col = 5
-            strQualification = grid.Value.ToString ' re use it
-            Integer.TryParse(strQualification, moneF)
-            If moneM <> 0 Then
+            strFemale = grid.Value.ToString
+            Integer.TryParse(strFemale, femaleQuantity)
+            If maleQuantity <> 0 Then
                 ' Male rows map to CountryCD 1 to 30: row 4 gives 1, row 33 gives 30. GetAnnexure
                 ' reverses this by adding 3.
                 mCountry = rowNo - 3
@@ -118,11 +118,11 @@ Public Class frmAnnexure
                 sql(6) = ","
                 sql(7) = mCountry
                 sql(8) = ","
-                sql(9) = moneM
+                sql(9) = maleQuantity
                 sql(10) = ")"
                 ExecuteNonResultQuery(String.Concat(sql))
             End If
-            If moneF <> 0 Then
+            If femaleQuantity <> 0 Then
                 ' Female rows map to CountryCD 31 to 60: row 4 gives 31, row 33 gives 60.
                 ' GetAnnexure reverses this by subtracting 27.
                 fCountry = rowNo + 27
@@ -136,7 +136,7 @@ Public Class frmAnnexure
                 sql(6) = ","
                 sql(7) = fCountry
                 sql(8) = ","
-                sql(9) = moneF
+                sql(9) = femaleQuantity
                 sql(10) = ")"
                 ExecuteNonResultQuery(String.Concat(sql))
             End If
@@ -161,18 +161,18 @@ Public Class frmAnnexure
         sql(6) = " and CountryCD < 61"
         dt = ExecuteResultQuery(String.Concat(sql))
         Dim dr As DataRow
-        Dim Target As Object
-        Dim ca As Integer
+        Dim Target As Integer
+        Dim countryCD As Integer
         For Each dr In dt.Rows
-            ca = dr.Item("CountryCD").ToString
+            countryCD = dr.Item("CountryCD").ToString
             ' Codes outside 1 to 60 match neither branch and are ignored.
-            If ca >= 1 And ca <= 30 Then 'male
+            If countryCD >= 1 And countryCD <= 30 Then 'male
                 Target = CInt(dr.Item("CountryCD").ToString) + 3
                 If dr.Item("Quantity") = "0" Then
                 Else
                     grid.SetText(2, Target, dr.Item("Quantity").ToString)
                 End If
-            ElseIf ca >= 31 And ca <= 60 Then ' female
+            ElseIf countryCD >= 31 And countryCD <= 60 Then ' female
                 Target = CInt(dr.Item("CountryCD").ToString) - 27
                 If dr.Item("Quantity") = "0" Then
                 Else

@@ -101,7 +101,7 @@ Public Class frmAnnexure2
     Private Sub GetAnnexure()
         Dim vDataTable As DataTable = Nothing
         Dim vDataRow As DataRow = Nothing
-        Dim vCD As Object
+        Dim vCD As Integer
         Dim vCountryCD As Integer
 
         ' Both entry columns are cleared first, so codes with no stored row show blank rather than

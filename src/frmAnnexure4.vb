@@ -45,23 +45,23 @@ Public Class frmAnnexure4
         ' All codes above 180 are deleted before inserting, so saving twice never duplicates rows,
         ' and cleared cells disappear from the table.
         ExecuteNonResultQuery("Delete * from tbl_AnnexureA where CollegeEmisNumber = " & gCollegeEMIS & " and CampusEmisnumber = " & gCampusEMIS & " and SurveyYear = " & gYear & " and CountryCD > 180")
-        Dim V As String = ""
-        Dim count As Integer = 0
-        Dim code As Integer
-        Dim V1 As Integer
+        Dim cellText As String = ""
+        Dim countryCD As Integer = 0
+        Dim gridRow As Integer
+        Dim quantity As Integer
         ' Grid rows 4 to 7 map to country codes 181 to 184 (code + 177), e.g. row 6 becomes 183.
-        For code = 4 To 7
+        For gridRow = 4 To 7
             grid.Col = 2
-            grid.Row = code
-            V = grid.Value.ToString()
-            V1 = 0
-            Integer.TryParse(V, V1)
+            grid.Row = gridRow
+            cellText = grid.Value.ToString()
+            quantity = 0
+            Integer.TryParse(cellText, quantity)
             ' Blank, non-numeric and zero entries parse to 0 and are not stored.
-            If Not V1 = 0 Then
-                count = code + 177
+            If Not quantity = 0 Then
+                countryCD = gridRow + 177
                 ExecuteNonResultQuery("Insert into tbl_AnnexureA" & _
        "(CollegeEmisNumber,CampusEmisnumber,SurveyYear,CountryCD,Quantity)" & _
-       "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & gYear & "," & count & "," & V1 & ")")
+       "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & gYear & "," & countryCD & "," & quantity & ")")
             End If
         Next
 
@@ -71,23 +71,23 @@ Public Class frmAnnexure4
         ' Clearing first stops values from an earlier load staying in rows with no stored record.
         grid.ClearRange(2, 4, 2, 7, True)
 
-        Dim r As DataTable = ExecuteResultQuery("Select * from tbl_AnnexureA where CollegeEmisNumber = " & gCollegeEMIS & " and CampusEmisnumber = " & gCampusEMIS & " and SurveyYear = " & gYear & " and CountryCD > 180")
+        Dim dt As DataTable = ExecuteResultQuery("Select * from tbl_AnnexureA where CollegeEmisNumber = " & gCollegeEMIS & " and CampusEmisnumber = " & gCampusEMIS & " and SurveyYear = " & gYear & " and CountryCD > 180")
         ' This total covers every country code for the campus and year, not only the four on this
         ' page.
-        Dim r1 As DataTable = ExecuteResultQuery("Select sum(Quantity) from tbl_AnnexureA where CollegeEmisNumber = " & gCollegeEMIS & " and CampusEmisnumber = " & gCampusEMIS & " and SurveyYear = " & gYear)
-        For Each myRow As DataRow In r.Rows
+        Dim dtTotal As DataTable = ExecuteResultQuery("Select sum(Quantity) from tbl_AnnexureA where CollegeEmisNumber = " & gCollegeEMIS & " and CampusEmisnumber = " & gCampusEMIS & " and SurveyYear = " & gYear)
+        For Each myRow As DataRow In dt.Rows
 
             ' Only codes 181 to 184 are shown; row = code - 177.
             Select Case CInt(myRow("CountryCD").ToString) - 181
                 Case 0, 1, 2, 3
-                    Dim count As Object = CInt(myRow("CountryCD").ToString) - 177
+                    Dim gridRow As Integer = CInt(myRow("CountryCD").ToString) - 177
                     If myRow("Quantity") = "0" Then
                     Else
-                        grid.SetText(2, count, myRow("Quantity").ToString)
+                        grid.SetText(2, gridRow, myRow("Quantity").ToString)
                     End If
             End Select
         Next
-        For Each Row As DataRow In r1.Rows
+        For Each Row As DataRow In dtTotal.Rows
             ' Reads the unnamed sum column as "Expr1000".
             grid.SetText(5, 7, Row("Expr1000").ToString)
         Next

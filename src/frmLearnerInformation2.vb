@@ -61,13 +61,13 @@ Public Class frmLearnerInformation2
     Private Sub SaveNCV()
 
         Dim dbSQL As String
-        Dim Count1 As Integer
-        Dim Count2 As Integer
-        Dim Count3 As Integer
+        Dim intRow As Integer
+        Dim intCol As Integer
+        Dim quantity As Integer
         Dim CountGend As Integer
         Dim CountRac As Integer
         Dim CountProg As Integer
-        Dim gridsql As String
+        Dim cellText As String
 
         dbSQL = "Delete * from tbl_StudentPopulationGroupNCV where collegeemisnumber = " _
             & modGeneral.gCollegeEMIS _
@@ -78,30 +78,30 @@ Public Class frmLearnerInformation2
 
         ExecuteNonResultQuery(dbSQL)
 
-        Count1 = 0
-        Count2 = 0
-        Count3 = 0
+        intRow = 0
+        intCol = 0
+        quantity = 0
         CountGend = 0
         CountRac = 0
         CountProg = 0
-        gridsql = ""
+        cellText = ""
 
         ' Grid rows 4 to 22 hold programme codes 1 to 19 (row minus 3). GetNCV adds the 3 back and
         ' clears the same block, so the ranges must change together.
-        For Count1 = 4 To 22
-            CountProg = Count1 - 3
+        For intRow = 4 To 22
+            CountProg = intRow - 3
 
-            For Count2 = 3 To 12
+            For intCol = 3 To 12
                 ' Columns 3 to 12 come in pairs per race code 1 to 5, with gender 1 first and
                 ' gender 2 second in each pair. For example, column 8 gives offset 5, which is
                 ' race 3, gender 2.
-                Select Case Count2 - 3
+                Select Case intCol - 3
                     Case 0, 2, 4, 6, 8
                         CountGend = 1
                     Case 1, 3, 5, 7, 9
                         CountGend = 2
                 End Select
-                Select Case Count2 - 3
+                Select Case intCol - 3
                     Case 0, 1
                         CountRac = 1
                     Case 2, 3
@@ -113,14 +113,14 @@ Public Class frmLearnerInformation2
                     Case 8, 9
                         CountRac = 5
                 End Select
-                grid.Col = Count2
-                grid.Row = Count1
-                gridsql = grid.Value.ToString
-                Count3 = 0
-                ' Text that is empty or not a whole number leaves Count3 at 0, so the cell is
+                grid.Col = intCol
+                grid.Row = intRow
+                cellText = grid.Value.ToString
+                quantity = 0
+                ' Text that is empty or not a whole number leaves quantity at 0, so the cell is
                 ' skipped and not saved.
-                Integer.TryParse(gridsql, Count3)
-                If Count3 <> 0 Then
+                Integer.TryParse(cellText, quantity)
+                If quantity <> 0 Then
                     dbSQL = "Insert into tbl_StudentPopulationGroupNCV(CollegeEmisNumber,CampusEmisnumber,programmeCD,raceCD,GenderCD,SurveyYear,Quantity)VALUES(" _
                         & modGeneral.gCollegeEMIS _
                         & "," _
@@ -134,7 +134,7 @@ Public Class frmLearnerInformation2
                         & "," _
                         & modGeneral.gYear _
                         & "," _
-                        & Count3 _
+                        & quantity _
                         & ")"
                     ExecuteNonResultQuery(dbSQL)
                 End If
@@ -152,8 +152,8 @@ Public Class frmLearnerInformation2
 
         Dim tbl As DataTable
         Dim row As DataRow
-        Dim Progcd As Integer = 0
-        Dim ColCD As Integer = 0
+        Dim gridRow As Integer = 0
+        Dim gridCol As Integer = 0
 
         Dim dbSQL As String
 
@@ -168,29 +168,29 @@ Public Class frmLearnerInformation2
 
         For Each row In tbl.Rows
 
-            Progcd = row.Item("programmeCD") + 3
+            gridRow = row.Item("programmeCD") + 3
 
             ' This is the inverse of the column mapping in SaveNCV and must be kept in step with
             ' it.
             Select Case row.Item("racecd")
                 Case 1
-                    If row.Item("gendercd") = 1 Then ColCD = 3
-                    If row.Item("gendercd") = 2 Then ColCD = 4
+                    If row.Item("gendercd") = 1 Then gridCol = 3
+                    If row.Item("gendercd") = 2 Then gridCol = 4
                 Case 2
-                    If row.Item("gendercd") = 1 Then ColCD = 5
-                    If row.Item("gendercd") = 2 Then ColCD = 6
+                    If row.Item("gendercd") = 1 Then gridCol = 5
+                    If row.Item("gendercd") = 2 Then gridCol = 6
                 Case 3
-                    If row.Item("gendercd") = 1 Then ColCD = 7
-                    If row.Item("gendercd") = 2 Then ColCD = 8
+                    If row.Item("gendercd") = 1 Then gridCol = 7
+                    If row.Item("gendercd") = 2 Then gridCol = 8
                 Case 4
-                    If row.Item("gendercd") = 1 Then ColCD = 9
-                    If row.Item("gendercd") = 2 Then ColCD = 10
+                    If row.Item("gendercd") = 1 Then gridCol = 9
+                    If row.Item("gendercd") = 2 Then gridCol = 10
                 Case 5
-                    If row.Item("gendercd") = 1 Then ColCD = 11
-                    If row.Item("gendercd") = 2 Then ColCD = 12
+                    If row.Item("gendercd") = 1 Then gridCol = 11
+                    If row.Item("gendercd") = 2 Then gridCol = 12
             End Select
             If CInt(row.Item("quantity")) <> 0 Then
-                grid.SetText(ColCD, Progcd, row.Item("quantity").ToString)
+                grid.SetText(gridCol, gridRow, row.Item("quantity").ToString)
             End If
 
         Next

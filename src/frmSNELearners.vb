@@ -50,9 +50,9 @@ Public Class frmSNELearners
     Private Sub SaveSNEStudents()
         Dim c As Integer
         Dim r As Integer
-        Dim iRow As Integer
+        Dim iDisabilityCD As Integer
         Dim iGender As Integer
-        Dim iDisability As Integer
+        Dim iQuantity As Integer
         Dim sValue As String
 
         'make sure the table is empty for that campus
@@ -64,7 +64,7 @@ Public Class frmSNELearners
             For r = 4 To 19 Step 1
                 ' Grid rows 4 to 19 map to disabilityCD 1 to 16, so row 4 is code 1 and row 19 is
                 ' code 16.
-                iRow = r - 3
+                iDisabilityCD = r - 3
 
                 ' Column 2 holds gender code 1 and column 3 holds gender code 2.
                 Select Case c - 2
@@ -76,15 +76,15 @@ Public Class frmSNELearners
                 grid.Row = r
                 grid.Col = c
                 sValue = grid.Value.ToString
-                iDisability = 0
-                ' If TryParse fails, iDisability is set to 0, so text that is not a whole number
+                iQuantity = 0
+                ' If TryParse fails, iQuantity is set to 0, so text that is not a whole number
                 ' is dropped like an empty cell.
-                Integer.TryParse(sValue, iDisability)
-                If iDisability = 0 Then
+                Integer.TryParse(sValue, iQuantity)
+                If iQuantity = 0 Then
                 Else
 
                     ExecuteNonResultQuery("Insert into tbl_SNEstudentEnrolment(CollegeEmisNumber,CampusEmisnumber,disabilityCD,GenderCD,SurveyYear,Quantity)VALUES(" & gCollegeEMIS & "," & gCampusEMIS & _
-                   "," & iRow & "," & iGender & "," & gYear & "," & iDisability & ")")
+                   "," & iDisabilityCD & "," & iGender & "," & gYear & "," & iQuantity & ")")
 
                 End If
 

@@ -45,7 +45,7 @@ Public Class frmStudentReg
         'This procedure will save the data on the grid to the database, the grid is populated with the Row being the type of registration
         'while the columns refer to the gender, col 3 = Males and col 4 = females.
 
-        Dim qty As Integer
+        Dim registrationType As Integer
         Dim gender As Integer
         Dim s As String
         Dim value As Integer
@@ -72,7 +72,7 @@ Public Class frmStudentReg
                         gender = 2
                 End Select
                 'Check what the row is for the type of registration
-                qty = rowNumber - 2
+                registrationType = rowNumber - 2
                 'Assign the row and col to identify what value from the grid to be stored on the database
                 gridStudentRegistrations.Row = rowNumber
                 ' Row and Col select the cell that Value reads.
@@ -89,7 +89,7 @@ Public Class frmStudentReg
                 If value <> 0 Then
                     modDatabaseConnection.ExecuteNonResultQuery("Insert into tbl_StudentRegistration" & _
                                           "(CollegeEmisNumber,CampusEmisnumber,RegistrationTypeCD,GenderCD,SurveyYear,Quantity)" & _
-                                          "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & qty & "," & gender & "," & gYear & "," & value & ")")
+                                          "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & registrationType & "," & gender & "," & gYear & "," & value & ")")
                 End If
             Next
         Next
@@ -101,7 +101,7 @@ Public Class frmStudentReg
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub GetRegistration()
-        Dim qty As Integer = 0
+        Dim rowNumber As Integer = 0
         Dim col As Integer = 0
         Dim reg As DataTable
         reg = modDatabaseConnection.ExecuteResultQuery("Select * from tbl_studentregistration" & _
@@ -117,11 +117,11 @@ Public Class frmStudentReg
                 col = 4 'female
 
             End If
-            qty = row("registrationtypecd") + 2
+            rowNumber = row("registrationtypecd") + 2
             ' Zero quantities are left as blank cells.
             If row("quantity") = 0 Then
             Else
-                gridStudentRegistrations.SetText(col, qty, row("quantity").ToString)
+                gridStudentRegistrations.SetText(col, rowNumber, row("quantity").ToString)
             End If
         Next
 
