@@ -44,7 +44,7 @@ Public Class frmStudentEnrolment
         Dim ingrade As Integer
         Dim ingender As Integer
         Dim tmpStr As String
-        Dim tmpInt As Integer
+        Dim inpopulationgroup As Integer
 
         ' Saving replaces every stored row for this college, campus and year, so anything not
         ' reinserted below is gone after a save.
@@ -53,7 +53,7 @@ Public Class frmStudentEnrolment
         row = 0
         col = 0
         ingender = 0
-        tmpInt = 0
+        inpopulationgroup = 0
         ingrade = 0
         tmpStr = ""
 
@@ -74,11 +74,11 @@ Public Class frmStudentEnrolment
                 End Select
 
                 Select Case col
-                    Case 3, 4 : tmpInt = 1
-                    Case 5, 6 : tmpInt = 2
-                    Case 7, 8 : tmpInt = 3
-                    Case 9, 10 : tmpInt = 4
-                    Case 11, 12 : tmpInt = 5
+                    Case 3, 4 : inpopulationgroup = 1
+                    Case 5, 6 : inpopulationgroup = 2
+                    Case 7, 8 : inpopulationgroup = 3
+                    Case 9, 10 : inpopulationgroup = 4
+                    Case 11, 12 : inpopulationgroup = 5
                 End Select
 
                 With grid
@@ -102,7 +102,7 @@ Public Class frmStudentEnrolment
                 If (value) Then
                     ExecuteNonResultQuery("Insert into tbl_StudentPopulationGroupNSC" & _
                                "(CollegeEmisNumber,CampusEmisnumber,Grade,PopulationGroupCD,GenderCD,SurveyYear,Quantity)" & _
-                               "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & ingrade & "," & tmpInt & "," & _
+                               "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & ingrade & "," & inpopulationgroup & "," & _
                                ingender & "," & gYear & "," & value & ")")
                 End If
 
@@ -159,15 +159,15 @@ Public Class frmStudentEnrolment
     Private Sub SaveShortCourses()
         Dim row As Integer
 
-        Dim tmpStr As Object
-        Dim tmpString As Object
+        Dim tmpNQFLevel As Object
+        Dim tmpFieldText As Object
         Dim tmpNQFField As Object
         Dim tmpPROGRAMNAME
         Dim COURSE As Object
         Dim CREDIT As Object
         Dim CREDITBEARING As Object
         Dim enrolmenttotal
-        Dim tmpQualificationId
+        Dim tmpLevelText
 
         ExecuteNonResultQuery("Delete * from tbl_ShortCourses where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
 
@@ -189,12 +189,12 @@ Public Class frmStudentEnrolment
                 COURSE = .Value.ToString
 
                 .Col = 4
-                tmpQualificationId = .Value.ToString
-                tmpStr = getNQFLEVEL(tmpQualificationId)
+                tmpLevelText = .Value.ToString
+                tmpNQFLevel = getNQFLEVEL(tmpLevelText)
 
                 .Col = 5
-                tmpString = .Value.ToString
-                tmpNQFField = getNQFFIELD(tmpString)
+                tmpFieldText = .Value.ToString
+                tmpNQFField = getNQFFIELD(tmpFieldText)
 
                 .Col = 6
                 CREDIT = .Value.ToString
@@ -207,11 +207,11 @@ Public Class frmStudentEnrolment
 
                 ' A row is stored only when its level cell reads "1" to "8" and the enrolment
                 ' total is not empty. Other rows are dropped without a message.
-                If ((tmpStr >= 1) And (enrolmenttotal <> "")) Then
+                If ((tmpNQFLevel >= 1) And (enrolmenttotal <> "")) Then
                     ExecuteNonResultQuery("Insert into tbl_ShortCourses" & _
                                           "(CollegeEmisNumber, CampusEMISNumber, ProgramName, CourseName, NQFLevel, NQFField, Credit, CreditBearing, EnrolmentTotal, surveyyear)" & _
                                           "VALUES(" & gCollegeEMIS & ", " & gCampusEMIS & ", '" & safesql(tmpPROGRAMNAME) & "', '" & safesql(COURSE) & _
-                                          "', " & tmpStr & ", " & tmpNQFField & ", " & SqlCellValue(CREDIT) & ", " & SqlCellValue(CREDITBEARING) & ", " & SqlCellValue(enrolmenttotal) & ", " & gYear & ")")
+                                          "', " & tmpNQFLevel & ", " & tmpNQFField & ", " & SqlCellValue(CREDIT) & ", " & SqlCellValue(CREDITBEARING) & ", " & SqlCellValue(enrolmenttotal) & ", " & gYear & ")")
 
                 End If
             End With
@@ -295,8 +295,8 @@ Public Class frmStudentEnrolment
     ''' Maps the text "1" to "7" to its field number. Any other text gives 0, which is still
     ''' inserted as the field.
     ''' </summary>
-    Private Function getNQFFIELD(ByVal nlev As String) As Long
-        Select Case nlev
+    Private Function getNQFFIELD(ByVal nfield As String) As Long
+        Select Case nfield
             Case "1"
                 Return 1
             Case "2"
@@ -315,8 +315,8 @@ Public Class frmStudentEnrolment
                 Return 0
         End Select
     End Function
-    Private Function setNQFFIELD(ByVal nlev As Long) As String
-        Select Case nlev
+    Private Function setNQFFIELD(ByVal nfield As Long) As String
+        Select Case nfield
             Case 1
                 Return "Agriculture"
             Case 2
@@ -418,7 +418,6 @@ Public Class frmStudentEnrolment
 
     Private Sub BuildSheet()
         Dim i, j As Integer
-        Dim Value As Integer
         Dim tmpStr As String
         Dim tmpStr2 As String
 

@@ -39,8 +39,8 @@ Public Class frmStudentTotals
     Private Sub SaveStudentTotals()
 
 
-        Dim programme, categoryType, gender, quantity As Integer
-        Dim Value1 As String
+        Dim programme, gender, quantity As Integer
+        Dim cellText As String
         Dim c As Integer
 
 
@@ -52,7 +52,6 @@ Public Class frmStudentTotals
         gender = 0
         programme = 0
         quantity = 0
-        categoryType = 0
 
         For c = 4 To 13
             Select Case c
@@ -81,13 +80,13 @@ Public Class frmStudentTotals
 
             End Select
 
-            Value1 = ""
+            cellText = ""
             gridStudentTotals.Col = c
             gridStudentTotals.Row = 4
-            Value1 = gridStudentTotals.Value.ToString
+            cellText = gridStudentTotals.Value.ToString
             ' When the text does not parse, TryParse sets quantity to 0, so blank or non-numeric
             ' cells are skipped.
-            Integer.TryParse(Value1, quantity)
+            Integer.TryParse(cellText, quantity)
 
             If quantity <> 0 Then
 
@@ -124,11 +123,11 @@ Public Class frmStudentTotals
             End Select
 
 
-            Value1 = ""
+            cellText = ""
             gridStudentTotals.Col = c
             gridStudentTotals.Row = 5
-            Value1 = gridStudentTotals.Value.ToString
-            Integer.TryParse(Value1, quantity)
+            cellText = gridStudentTotals.Value.ToString
+            Integer.TryParse(cellText, quantity)
             If quantity <> 0 Then
                 ExecuteNonResultQuery("Insert into tbl_StudentEnrolmentInternational(CollegeEmisNumber,CampusEmisnumber,ProgrammeTypeCD,GenderCD,SurveyYear,Quantity)" & _
                   "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & _
@@ -144,14 +143,12 @@ Public Class frmStudentTotals
     Private Sub SaveAgreements()
 
 
-        Dim row, col, programme, gender, value1, value As Integer
-        Dim Value2 As String
+        Dim category, programme, gender, value As Integer
+        Dim cellText As String
         Dim c, r As Integer
 
-        value1 = 0
         value = 0
-        col = 0
-        Value2 = ""
+        cellText = ""
         c = 0
 
         ExecuteNonResultQuery("Delete * from tbl_Studentcategories where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
@@ -182,18 +179,18 @@ Public Class frmStudentTotals
 
                 ' Grid rows 10 to 12 are stored as category codes 1 to 3. For example, row 11
                 ' gives category 2. GetAgreements adds 9 back.
-                row = r - 9
+                category = r - 9
 
 
 
                 gridStudentTotals.Row = r
                 gridStudentTotals.Col = c
-                Value2 = gridStudentTotals.Value.ToString
+                cellText = gridStudentTotals.Value.ToString
 
                 Try
                     ' Non-numeric text falls back to 0 and is not saved. CInt rounds a decimal
                     ' entry, so 2.6 is stored as 3.
-                    value = CInt(Value2)
+                    value = CInt(cellText)
                 Catch ex As Exception
                     value = 0
                 End Try
@@ -203,7 +200,7 @@ Public Class frmStudentTotals
                 Else
                     ExecuteNonResultQuery("Insert into tbl_Studentcategories(CollegeEmisNumber,CampusEmisnumber,ProgrammeTypeCD,categoryTypeCD,GenderCD,SurveyYear,Quantity)" & _
                     "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & _
-                    programme & "," & row & "," & gender & "," & gYear & "," & value & ")")
+                    programme & "," & category & "," & gender & "," & gYear & "," & value & ")")
 
                 End If
 
@@ -230,12 +227,12 @@ Public Class frmStudentTotals
             programme = 0
 
 
-            row = 4
+            category = 4
 
-            Value2 = gridStudentTotals.Value.ToString
+            cellText = gridStudentTotals.Value.ToString
 
             Try
-                value = CInt(Value2)
+                value = CInt(cellText)
             Catch ex As Exception
                 value = 0
             End Try
@@ -248,7 +245,7 @@ Public Class frmStudentTotals
 
                 ExecuteNonResultQuery("Insert into tbl_StudentCategories(CollegeEmisNumber,CampusEmisnumber,ProgrammeTypeCD,categoryTypeCD,GenderCD,SurveyYear,Quantity)" & _
                    "VALUES(" & gCollegeEMIS & "," & gCampusEMIS & "," & _
-                   programme & "," & row & "," & gender & "," & gYear & "," & value & ")")
+                   programme & "," & category & "," & gender & "," & gYear & "," & value & ")")
 
             End If
         Next
@@ -268,14 +265,14 @@ Public Class frmStudentTotals
 
     Private Sub GetAgreements()
         Dim row, col As Integer
-        Dim temp As DataTable
+        Dim dtCategories As DataTable
         Dim r As DataRow = Nothing
 
-        temp = ExecuteResultQuery("Select * from tbl_studentcategories where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
+        dtCategories = ExecuteResultQuery("Select * from tbl_studentcategories where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
 
         col = 0
         row = 0
-        For Each r In temp.Rows()
+        For Each r In dtCategories.Rows()
 
             ' Programme 0 uses the fixed row 17. Every other programme takes its row from the
             ' category code.
@@ -322,18 +319,17 @@ Public Class frmStudentTotals
     ''' </summary>
     Private Sub GetStudentTotals()
         Dim col As Integer
-        Dim TempFT, TempDT As DataTable
-        Dim val As Integer = 0
+        Dim dtLocal, dtInternational As DataTable
         Dim r As DataRow = Nothing
 
 
-        TempFT = ExecuteResultQuery("Select * from tbl_studentEnrolment where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
-        TempDT = ExecuteResultQuery("Select * from tbl_studentEnrolmentInternational where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
+        dtLocal = ExecuteResultQuery("Select * from tbl_studentEnrolment where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
+        dtInternational = ExecuteResultQuery("Select * from tbl_studentEnrolmentInternational where collegeemisnumber = " & gCollegeEMIS & " and campusemisnumber = " & gCampusEMIS & " and surveyyear = " & gYear)
 
         col = 0
 
 
-        For Each r In TempFT.Rows()
+        For Each r In dtLocal.Rows()
 
             Select Case CInt(r("programmetypeCD"))
 
@@ -367,7 +363,7 @@ Public Class frmStudentTotals
         r = Nothing
 
 
-        For Each r In TempDT.Rows()
+        For Each r In dtInternational.Rows()
 
             Select Case CInt(r("programmetypeCD"))
 
