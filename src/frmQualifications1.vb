@@ -33,10 +33,8 @@ Public Class frmQualifications1
     Private Sub SaveLecturerQualifications()
 
         Dim SQL As String
-        Dim input As String = ""
-        Dim intResponse As Integer
         Dim strResponse As String = ""
-        Dim intCount As Integer = 0
+        Dim intQualificationCD As Integer = 0
         ' Removes every code below 31 for this lecturer and year, then re-inserts the ticked ones,
         ' so rows 3-35 of this grid own codes 1-30.
         SQL = "Delete from  tbl_Lecturer_qualificationtypes where IDnumber = '" & Replace(gEducatorID, "'", "''") & _
@@ -56,11 +54,11 @@ Public Class frmQualifications1
                 ' Column 1 holds the qualification code that is inserted. A row with no code there
                 ' writes nothing.
                 If Not strResponse = "" Then
-                    Integer.TryParse(strResponse, intCount)
+                    Integer.TryParse(strResponse, intQualificationCD)
                     SQL = "insert into tbl_Lecturer_qualificationtypes" & _
                           "(NatEMIS,datayear,IDNumber,qualificationCD)" & _
                           "VALUES(" & gCollegeEMIS & "," & gYear & ",'" & _
-                          Replace(gEducatorID, "'", "''") & "'," & intCount & ")"
+                          Replace(gEducatorID, "'", "''") & "'," & intQualificationCD & ")"
                     ExecuteNonResultQuery(SQL)
                 End If
             ElseIf strResponse = "0" Then
@@ -76,7 +74,7 @@ Public Class frmQualifications1
 
         Dim SQL As String
         Dim row As DataRow
-        Dim num As Integer
+        Dim intRow As Integer
         ' Only column 3 is cleared here, so the yellow markers in column 2 persist until Save
         ' whitens them.
         gridQual.ClearRange(3, 3, 35, 3, True)
@@ -93,20 +91,20 @@ Public Class frmQualifications1
 
                 Case 1, 2
 
-                    num = CInt(row.Item("qualificationCD").ToString) + 2
+                    intRow = CInt(row.Item("qualificationCD").ToString) + 2
 
                 Case 3 To 16
 
-                    num = CInt(row.Item("qualificationCD").ToString) + 3
+                    intRow = CInt(row.Item("qualificationCD").ToString) + 3
 
 
                 Case 17 To 20
 
-                    num = CInt(row.Item("qualificationCD").ToString) + 4
+                    intRow = CInt(row.Item("qualificationCD").ToString) + 4
 
                 Case 21 To 30
 
-                    num = CInt(row.Item("qualificationCD").ToString) + 5
+                    intRow = CInt(row.Item("qualificationCD").ToString) + 5
 
                 Case Else
 
@@ -115,9 +113,9 @@ Public Class frmQualifications1
             End Select
 
             ' Column 2 turns yellow to mark a tick that came from the database.
-            gridQual.SetText(3, num, "1")
+            gridQual.SetText(3, intRow, "1")
             gridQual.Col = 2
-            gridQual.Row = num
+            gridQual.Row = intRow
             gridQual.BackColor = Color.Yellow
 
         Next

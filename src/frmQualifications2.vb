@@ -51,11 +51,11 @@ Public Class frmQualifications2
         Dim ix As Integer
         Dim strsql As String
         Dim tmpstr As String
-        Dim teachingYrs As Integer
+        Dim qualificationCD As Integer
         ix = 0
         strsql = ""
         tmpstr = ""
-        teachingYrs = 0
+        qualificationCD = 0
         ' first - delete all records for the educator and datayear
         ExecuteNonResultQuery("Delete from  tbl_Lecturer_qualificationtypes where IDnumber = '" & Replace(gEducatorID, "'", "''") & "' and qualificationCD >= 31 and datayear = " & gYear)
         ix = 3
@@ -66,11 +66,11 @@ Public Class frmQualifications2
             If tmpstr = "1" Then
                 gridQual.Col = 1
                 tmpstr = gridQual.Value.ToString
-                ' TryParse sets teachingYrs to 0 when column 1 is empty or not a number, so no
+                ' TryParse sets qualificationCD to 0 when column 1 is empty or not a number, so no
                 ' value carries over from the previous row and no insert is made.
-                Integer.TryParse(tmpstr, teachingYrs)
-                If Not teachingYrs = 0 Then
-                    strsql = "insert into tbl_Lecturer_qualificationtypes(NatEMIS,datayear,IDNumber,qualificationCD)VALUES(" & gCollegeEMIS & "," & gYear & ",'" & Replace(gEducatorID, "'", "''") & "'," & teachingYrs & ")"
+                Integer.TryParse(tmpstr, qualificationCD)
+                If Not qualificationCD = 0 Then
+                    strsql = "insert into tbl_Lecturer_qualificationtypes(NatEMIS,datayear,IDNumber,qualificationCD)VALUES(" & gCollegeEMIS & "," & gYear & ",'" & Replace(gEducatorID, "'", "''") & "'," & qualificationCD & ")"
                     ExecuteNonResultQuery(strsql)
                 End If
             ElseIf tmpstr = "0" Then
@@ -82,30 +82,30 @@ Public Class frmQualifications2
     End Sub
 
     Private Sub GetLecturerQualifications()
-        Dim appCode As Integer
+        Dim appRow As Integer
         Dim dt As DataTable = ExecuteResultQuery("select * from tbl_Lecturer_qualificationtypes where IDnumber = '" & Replace(gEducatorID, "'", "''") & "' and datayear = " & gYear)
         For Each dr As DataRow In dt.Rows
             ' Codes 31-35 map to rows 3-7 (31 gives 3, 35 gives 7) and 36-50 map to rows 9-23 (36
             ' gives 9, 50 gives 23). No code maps to row 8, and codes outside 31-50 are skipped.
             Select Case CInt(dr("qualificationCD").ToString)
                 Case 31 To 35
-                    appCode = CInt(dr("qualificationCD").ToString) - 28
+                    appRow = CInt(dr("qualificationCD").ToString) - 28
                 Case 36 To 50
-                    appCode = CInt(dr("qualificationCD").ToString) - 27
+                    appRow = CInt(dr("qualificationCD").ToString) - 27
                 Case Else
                     Continue For
             End Select
-            gridQual.SetText(9, appCode, "1")
+            gridQual.SetText(9, appRow, "1")
             gridQual.Col = 2
-            gridQual.Row = appCode
+            gridQual.Row = appRow
             gridQual.BackColor = Color.Yellow
         Next
     End Sub
 
     Private Sub SaveHours()
         ' get number of table types
-        Dim tbCD As Integer
-        tbCD = 0
+        Dim programmeTypeCD As Integer
+        programmeTypeCD = 0
         Dim ix, hrs, yrs, yrstr As Integer
         hrs = 0
         yrs = 0
@@ -128,20 +128,20 @@ Public Class frmQualifications2
             ' saved hours reload into the wrong programme row.
             Select Case ix
                 Case 27
-                    tbCD = 3
+                    programmeTypeCD = 3
                 Case 28
-                    tbCD = 6
+                    programmeTypeCD = 6
                 Case 29
-                    tbCD = 2
+                    programmeTypeCD = 2
                 Case 30
-                    tbCD = 4
+                    programmeTypeCD = 4
                 Case 31
-                    tbCD = 8
+                    programmeTypeCD = 8
             End Select
             ' A row with all three values zero is not stored, so it reloads as blank cells.
             If hrs = 0 And yrs = 0 And yrstr = 0 Then
             Else
-                ExecuteNonResultQuery("insert into tbl_Lectur_Hours(NatEMIS,datayear,IDNumber,ProgrammeTypeCD,TeachingHours,TeachingYears,TrainingYears)VALUES(" & gCollegeEMIS & "," & gYear & ",'" & Replace(gEducatorID, "'", "''") & "','" & tbCD & "','" & hrs & "','" & yrs & "','" & yrstr & "'" & ")")
+                ExecuteNonResultQuery("insert into tbl_Lectur_Hours(NatEMIS,datayear,IDNumber,ProgrammeTypeCD,TeachingHours,TeachingYears,TrainingYears)VALUES(" & gCollegeEMIS & "," & gYear & ",'" & Replace(gEducatorID, "'", "''") & "','" & programmeTypeCD & "','" & hrs & "','" & yrs & "','" & yrstr & "'" & ")")
             End If
             ix = ix + 1
         Loop
