@@ -34,21 +34,10 @@ Public Class frmEducatorData
         Dim sProfBody As String
         Dim sProfBodyName As String
         Dim sSurname As String
-        Dim sCountryOfBirth As String
         Dim sGender As String
         Dim sNationality As String
         Dim sCitizen As String
-        Dim dAge As String
-        Dim dCategory As String
-        Dim dRace As String
-        Dim dDisability As String
-        Dim dYearStarted As String
-        Dim dCountryOfBirth As String
-        Dim dGender As String
-        Dim dCitizen As String
-        Dim sYearStarted As String
 
-        dCategory = ""
         sCategory = ""
         sID = ""
         sTitle = ""
@@ -57,21 +46,12 @@ Public Class frmEducatorData
         sCitizen = ""
         sGender = ""
         sNationality = ""
-        dGender = ""
-        dCitizen = ""
         sRace = ""
-        dRace = ""
-        dDisability = ""
         sDisabilityDetails = ""
         sSignificantOther = ""
         sAge = ""
-        dAge = ""
         sProfBody = ""
         sProfBodyName = ""
-        dYearStarted = ""
-        sYearStarted = ""
-        sCountryOfBirth = ""
-        dCountryOfBirth = ""
 
         ' The cell coordinates must match the SetText positions in GetEducatorInformation, or data
         ' loads into one cell and saves from another.
@@ -187,9 +167,9 @@ Public Class frmEducatorData
     End Sub
     Private Sub GetEducatorInformation()
         Dim sAgeFull As String
+        Dim sAgeMonth As String
         Dim sAgeYear As String
-        Dim sAgeDate As String
-        Dim sAge As String
+        Dim sAgeDay As String
         Dim iLength As Integer
         Dim dt As DataTable
         Dim dr As DataRow
@@ -235,17 +215,17 @@ Public Class frmEducatorData
                 ' date cell's Value gives the date back as MMDDYYYY, so 05/03/75 is stored as 3051975.
                 If sAgeFull.Length >= 7 Then
                     iLength = sAgeFull.Length
-                    sAgeDate = sAgeFull.Substring(iLength - 2)
-                    sAgeYear = ""
+                    sAgeYear = sAgeFull.Substring(iLength - 2)
+                    sAgeMonth = ""
                     If iLength = 8 Then
-                        sAgeYear = sAgeFull.Substring(0, 2)
+                        sAgeMonth = sAgeFull.Substring(0, 2)
                     ElseIf iLength = 7 Then
-                        sAgeYear = "0" & sAgeFull.Substring(0, 1)
+                        sAgeMonth = "0" & sAgeFull.Substring(0, 1)
                     End If
-                    sAge = sAgeFull.Substring(iLength - 6, 2)
+                    sAgeDay = sAgeFull.Substring(iLength - 6, 2)
 
 
-                    grid.SetText(3, 11, sAge & "/" & sAgeYear & "/" & sAgeDate)
+                    grid.SetText(3, 11, sAgeDay & "/" & sAgeMonth & "/" & sAgeYear)
                 End If
                 grid.SetText(12, 11, dr("racecd").ToString)
                 grid.SetText(12, 12, dr("disabilitycd").ToString)

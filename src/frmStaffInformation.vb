@@ -68,7 +68,7 @@ Public Class frmStaffInformation
         Dim varValue As Integer = 0
 
         Dim strSQL As String
-        Dim strStaffCategory As String
+        Dim strQuantity As String
 
         ' Rows 5 to 10 hold three staff categories of two rows each. Odd rows are duration 1 and
         ' even rows are duration 2, so row 8 gives category 2, duration 2.
@@ -112,10 +112,10 @@ Public Class frmStaffInformation
                 gridStaffInfo.Row = intRow
                 gridStaffInfo.Col = intCol
 
-                strStaffCategory = gridStaffInfo.Value.ToString()
+                strQuantity = gridStaffInfo.Value.ToString()
                 ' TryParse leaves varValue at 0 when the text is blank or not a whole number, such
                 ' as "3.5". Those cells are then skipped like zero entries.
-                Integer.TryParse(strStaffCategory, varValue)
+                Integer.TryParse(strQuantity, varValue)
 
                 If varValue > 0 Then
                     strSQL = "INSERT INTO tbl_NumberStaff " & _
@@ -178,43 +178,43 @@ Public Class frmStaffInformation
 
             If varDurationCD = 1 Then
                 If varAppointmentNatureCD = 1 Then
-                    varRow = 4
+                    varColumn = 4
                 Else
-                    varRow = 5
+                    varColumn = 5
                 End If
             Else
                 If varAppointmentNatureCD = 1 Then
-                    varRow = 6
+                    varColumn = 6
                 Else
-                    varRow = 7
+                    varColumn = 7
                 End If
             End If
 
             If varStaffCategoryCD = 1 Then
                 If varGenderCD = 1 Then
-                    varColumn = 5
+                    varRow = 5
                 Else
-                    varColumn = 6
+                    varRow = 6
                 End If
             Else
                 If varStaffCategoryCD = 2 Then
                     If varGenderCD = 1 Then
-                        varColumn = 7
+                        varRow = 7
                     Else
-                        varColumn = 8
+                        varRow = 8
                     End If
                 Else
                     If varStaffCategoryCD = 3 Then
                         If varGenderCD = 1 Then
-                            varColumn = 9
+                            varRow = 9
                         Else
-                            varColumn = 10
+                            varRow = 10
                         End If
                     End If
                 End If
             End If
 
-            gridStaffInfo.SetText(varRow, varColumn, varValue.ToString())
+            gridStaffInfo.SetText(varColumn, varRow, varValue.ToString())
 
         Next
 
