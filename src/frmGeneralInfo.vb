@@ -75,12 +75,12 @@ Public Class frmGeneralInfo
     Private Sub SaveGeneralInfo()
         Dim Name, Telephone As String
         Dim postbox, postbag, postoffice, postcity, postcode, physicalbuildind As String
-        Dim Faxnumber, cellphone, cellphone1, email, contactperson As String
+        Dim Faxnumber, cellphone, cellphone1, email, manageremail As String
         Dim municipalarea, managername, telephone2, telephone3 As String
         Dim website, facsimilenumber, MISSystem, MISManagerName, MISTelepone, MISFacsimile As String
         Dim MISEMail, lat, lon, provincecode, COLLEGETradeName As String
         Dim Type As String
-        Dim physicalstreet, physicalcity, physicalcode, physicaladdress As String
+        Dim physicalnumber, physicalcity, physicalcode, physicalstreet As String
 
         '1.1
         Name = GetSpreadCellValue(Me.gridGeneralInfo, 6, 2)
@@ -99,10 +99,10 @@ Public Class frmGeneralInfo
         postcode = GetSpreadCellValue(Me.gridGeneralInfo, 14, 11)
         '1.5
         physicalbuildind = GetSpreadCellValue(Me.gridGeneralInfo, 8, 13)
-        physicalstreet = GetSpreadCellValue(Me.gridGeneralInfo, 8, 14)
-        physicaladdress = GetSpreadCellValue(Me.gridGeneralInfo, 8, 15)
+        physicalnumber = GetSpreadCellValue(Me.gridGeneralInfo, 8, 14)
+        physicalstreet = GetSpreadCellValue(Me.gridGeneralInfo, 8, 15)
         physicalcity = GetSpreadCellValue(Me.gridGeneralInfo, 8, 16)
-        If physicaladdress = "" Or physicalcity = "" Then
+        If physicalstreet = "" Or physicalcity = "" Then
             ShowMessage("Please Complete the physical address of the college to continue", "User Message")
             Exit Sub
         End If
@@ -129,7 +129,7 @@ Public Class frmGeneralInfo
         Faxnumber = GetSpreadCellValue(Me.gridGeneralInfo, 8, 25)
         cellphone1 = GetSpreadCellValue(Me.gridGeneralInfo, 14, 25)
         '1.12
-        contactperson = GetSpreadCellValue(Me.gridGeneralInfo, 8, 26)
+        manageremail = GetSpreadCellValue(Me.gridGeneralInfo, 8, 26)
         MISSystem = GetSpreadCellValue(Me.gridGeneralInfo, 14, 27)
         If MISSystem = "" Or MISSystem = "0" Then
             ShowMessage("Please complete question 1.17.1 to continue.", "User Message")
@@ -176,7 +176,7 @@ Public Class frmGeneralInfo
         End Select
 
 
-        modDatabaseConnection.ExecuteNonResultQuery("UPDATE tbl_GeneralCollegeInformation set Provincecd = " & provincecode & ", Collegetradename = '" & modDatabaseConnection.safesql(Trim(COLLEGETradeName)) & "', Postal_box = '" & modDatabaseConnection.safesql(Trim(postbox)) & "', Postal_bag = '" & modDatabaseConnection.safesql(Trim(postbag)) & "', Postal_office = '" & modDatabaseConnection.safesql(Trim(postoffice)) & "', Postal_city = '" & modDatabaseConnection.safesql(Trim(postcity)) & "', Postal_Code = '" & modDatabaseConnection.safesql(Trim(postcode)) & "', Physical_Building = '" & modDatabaseConnection.safesql(Trim(physicalbuildind)) & "', Telephone2 = '" & modDatabaseConnection.safesql(Trim(telephone2)) & "', Telephone3 = '" & modDatabaseConnection.safesql(Trim(telephone3)) & "', Fax1 = '" & modDatabaseConnection.safesql(Trim(Faxnumber)) & "', Cellphone1 = '" & modDatabaseConnection.safesql(Trim(cellphone1)) & "', Email1 = '" & modDatabaseConnection.safesql(Trim(contactperson)) & "', Physical_Street = '" & modDatabaseConnection.safesql(Trim(physicalstreet)) & " " & modDatabaseConnection.safesql(Trim(physicaladdress)) & "', Physical_City = '" & modDatabaseConnection.safesql(Trim(physicalcity)) & "', Physical_Code = '" & modDatabaseConnection.safesql(Trim(physicalcode)) & "', Cellphone = '" & modDatabaseConnection.safesql(Trim(cellphone)) & "', email = '" & modDatabaseConnection.safesql(Trim(email)) & "', website = '" & modDatabaseConnection.safesql(Trim(website)) & "', MISSystem = " & CInt(MISSystem) & ", MISManagerName = '" & modDatabaseConnection.safesql(Trim(MISManagerName)) & "', Municipalarea = '" & modDatabaseConnection.safesql(Trim(municipalarea)) & "', Manager = '" & modDatabaseConnection.safesql(Trim(managername)) & "', Telephone = '" & modDatabaseConnection.safesql(Trim(Telephone)) & "', Facsimile = '" & modDatabaseConnection.safesql(Trim(facsimilenumber)) & "', MISTelephone = '" & modDatabaseConnection.safesql(Trim(MISTelepone)) & "', MISFacsimile = '" & modDatabaseConnection.safesql(Trim(MISFacsimile)) & "', MISEmail= '" & modDatabaseConnection.safesql(Trim(MISEMail)) & "', MISYear = '" & gYear & "', GISLongitude = '" & Trim(lon) & "', GISlatitude = '" & Trim(lat) & "', collegetype = '" & Trim(Type) & "',SurveyYear = " & gYear & " where CollegeEmisNumber = " & gCollegeEMIS & " and Campusnumber = " & gCampusEMIS)
+        modDatabaseConnection.ExecuteNonResultQuery("UPDATE tbl_GeneralCollegeInformation set Provincecd = " & provincecode & ", Collegetradename = '" & modDatabaseConnection.safesql(Trim(COLLEGETradeName)) & "', Postal_box = '" & modDatabaseConnection.safesql(Trim(postbox)) & "', Postal_bag = '" & modDatabaseConnection.safesql(Trim(postbag)) & "', Postal_office = '" & modDatabaseConnection.safesql(Trim(postoffice)) & "', Postal_city = '" & modDatabaseConnection.safesql(Trim(postcity)) & "', Postal_Code = '" & modDatabaseConnection.safesql(Trim(postcode)) & "', Physical_Building = '" & modDatabaseConnection.safesql(Trim(physicalbuildind)) & "', Telephone2 = '" & modDatabaseConnection.safesql(Trim(telephone2)) & "', Telephone3 = '" & modDatabaseConnection.safesql(Trim(telephone3)) & "', Fax1 = '" & modDatabaseConnection.safesql(Trim(Faxnumber)) & "', Cellphone1 = '" & modDatabaseConnection.safesql(Trim(cellphone1)) & "', Email1 = '" & modDatabaseConnection.safesql(Trim(manageremail)) & "', Physical_Street = '" & modDatabaseConnection.safesql(Trim(physicalnumber)) & " " & modDatabaseConnection.safesql(Trim(physicalstreet)) & "', Physical_City = '" & modDatabaseConnection.safesql(Trim(physicalcity)) & "', Physical_Code = '" & modDatabaseConnection.safesql(Trim(physicalcode)) & "', Cellphone = '" & modDatabaseConnection.safesql(Trim(cellphone)) & "', email = '" & modDatabaseConnection.safesql(Trim(email)) & "', website = '" & modDatabaseConnection.safesql(Trim(website)) & "', MISSystem = " & CInt(MISSystem) & ", MISManagerName = '" & modDatabaseConnection.safesql(Trim(MISManagerName)) & "', Municipalarea = '" & modDatabaseConnection.safesql(Trim(municipalarea)) & "', Manager = '" & modDatabaseConnection.safesql(Trim(managername)) & "', Telephone = '" & modDatabaseConnection.safesql(Trim(Telephone)) & "', Facsimile = '" & modDatabaseConnection.safesql(Trim(facsimilenumber)) & "', MISTelephone = '" & modDatabaseConnection.safesql(Trim(MISTelepone)) & "', MISFacsimile = '" & modDatabaseConnection.safesql(Trim(MISFacsimile)) & "', MISEmail= '" & modDatabaseConnection.safesql(Trim(MISEMail)) & "', MISYear = '" & gYear & "', GISLongitude = '" & Trim(lon) & "', GISlatitude = '" & Trim(lat) & "', collegetype = '" & Trim(Type) & "',SurveyYear = " & gYear & " where CollegeEmisNumber = " & gCollegeEMIS & " and Campusnumber = " & gCampusEMIS)
         SaveSETA()
         'Set color of Save button back to original color
         Me.cmdSave.BackColor = Me.cmdNext.BackColor
@@ -348,11 +348,11 @@ Public Class frmGeneralInfo
     Private Sub LoadGeneralInfo()
         Dim dtCollegeInfo As DataTable
         dtCollegeInfo = modDatabaseConnection.ExecuteResultQuery("Select * from tbl_GeneralCollegeInformation WHERE CollegeEmisNumber = " & gCollegeEMIS & " and Campusnumber = " & gCampusEMIS)
-        Dim streetNumber As String
-        Dim houseNumber As Integer
         Dim streetName As String
+        Dim streetNameLength As Integer
+        Dim streetNumber As String
         Dim streetIndex As Integer
-        Dim streetNameLenght As Integer
+        Dim valueLength As Integer
         For Each drCollegeinfo As DataRow In dtCollegeInfo.Rows
 
             Me.gridGeneralInfo.SetText(6, 3, drCollegeinfo("Collegetradename").ToString)
@@ -367,13 +367,13 @@ Public Class frmGeneralInfo
             Me.gridGeneralInfo.SetText(8, 13, drCollegeinfo("Physical_Building").ToString)
             If Not IsDBNull(drCollegeinfo("physical_street")) Then
                 streetIndex = drCollegeinfo("physical_street").ToString.IndexOf(" ")
-                houseNumber = drCollegeinfo("physical_street").ToString.Length - streetIndex
-                streetNameLenght = drCollegeinfo("physical_street").ToString.Length
-                streetName = drCollegeinfo("physical_street").ToString.Substring(0, Math.Max(0, streetNameLenght - houseNumber))
-                streetNumber = drCollegeinfo("physical_street").ToString.Substring(streetIndex + 1, houseNumber - 1)
+                streetNameLength = drCollegeinfo("physical_street").ToString.Length - streetIndex
+                valueLength = drCollegeinfo("physical_street").ToString.Length
+                streetNumber = drCollegeinfo("physical_street").ToString.Substring(0, Math.Max(0, valueLength - streetNameLength))
+                streetName = drCollegeinfo("physical_street").ToString.Substring(streetIndex + 1, streetNameLength - 1)
 
-                Me.gridGeneralInfo.SetText(8, 14, streetName)
-                Me.gridGeneralInfo.SetText(8, 15, streetNumber)
+                Me.gridGeneralInfo.SetText(8, 14, streetNumber)
+                Me.gridGeneralInfo.SetText(8, 15, streetName)
             End If
 
             Me.gridGeneralInfo.SetText(8, 16, drCollegeinfo("Physical_City").ToString)

@@ -344,7 +344,7 @@ Public Class frmGeneralInformation
 
         Dim collegeTradeName As String = GetSpreadCellValue(grid, 6, 3)
 
-        Dim isTVETCollege As String = GetProvinceCD()
+        Dim provinceCD As String = GetProvinceCD()
 
         Dim collegePOBox As String = GetSpreadCellValue(grid, 8, 11)
 
@@ -456,7 +456,7 @@ Public Class frmGeneralInformation
         End Select
 
         'update the tbl_GeneralCollegeInformation with the data from the form
-        ExecuteNonResultQuery("UPDATE tbl_GeneralCollegeInformation set Provincecd = '" & isTVETCollege & "', " & _
+        ExecuteNonResultQuery("UPDATE tbl_GeneralCollegeInformation set Provincecd = '" & provinceCD & "', " & _
                               "Collegetradename = '" & safesql(Trim(collegeTradeName)) & "', " & _
                               "Postal_box = '" & safesql(Trim(collegePOBox)) & "', " & _
                               "Postal_bag = '" & safesql(Trim(collegePOBag)) & "', " & _
@@ -528,23 +528,23 @@ Public Class frmGeneralInformation
             If (Not IsDBNull(r("physical_street"))) Then
                 Dim len As Integer
                 Dim len1 As Integer
-                Dim a As String
-                Dim b As String
+                Dim streetNumber As String
+                Dim streetName As String
 
                 ' Physical_Street holds the street number and street joined by one space, so this
                 ' splits at the first space. For "12 Main Road": IndexOf gives 2, len1 = 12 - 2 =
-                ' 10, len = 11, a = Substring(0, 2) = "12", b = Substring(3, 9) = "Main Road".
-                ' With no number saved the value is " Main Road", giving a = "" and b = "Main
-                ' Road". A number that contains a space, such as "12 A", comes back as "12" and "A
-                ' Main Road". A stored value with no space comes back whole as the street, with no
-                ' number.
+                ' 10, len = 11, streetNumber = Substring(0, 2) = "12", streetName = Substring(3, 9)
+                ' = "Main Road". With no number saved the value is " Main Road", giving
+                ' streetNumber = "" and streetName = "Main Road". A number that contains a space,
+                ' such as "12 A", comes back as "12" and "A Main Road". A stored value with no space
+                ' comes back whole as the street, with no number.
                 len = r("physical_street").ToString.IndexOf(" ")
                 len1 = r("physical_street").ToString.Length - len
                 len = r("physical_street").ToString.Length - 1
-                a = r("physical_street").ToString.Substring(0, Math.Max(0, len - len1 + 1))
-                b = r("physical_street").ToString.Substring(len - len1 + 2, len1 - 1)
-                grid.SetText(8, 17, a)
-                grid.SetText(8, 18, b)
+                streetNumber = r("physical_street").ToString.Substring(0, Math.Max(0, len - len1 + 1))
+                streetName = r("physical_street").ToString.Substring(len - len1 + 2, len1 - 1)
+                grid.SetText(8, 17, streetNumber)
+                grid.SetText(8, 18, streetName)
             End If
 
             grid.SetText(8, 19, r("Physical_City").ToString())
