@@ -18,7 +18,6 @@ Public Class frmSelectDatabase
     End Sub
 
     Private Sub LoadDatabaseNames()
-        Dim dir() As String = System.IO.Directory.GetFiles(Application.StartupPath & "\PrivateTVETData" & gYear.ToString)
         Dim di As System.IO.DirectoryInfo = New IO.DirectoryInfo(DatabasePath)
         Dim diar1 As IO.FileInfo() = di.GetFiles()
         Dim dra As IO.FileInfo

@@ -46,7 +46,7 @@ Public Class frmSiteMenu
     Private Sub SaveSites()
         Dim sSQL As String = ""
         Dim nCampusCount As Integer = 4
-        Dim nSiteId As Integer = 0
+        Dim nRow As Integer = 0
         Dim vEmisNumber As String = ""
         Dim vcampusName As String = ""
         Dim sprovnumber As String = ""
@@ -57,9 +57,9 @@ Public Class frmSiteMenu
         nCampusCount = 4
         ' Grid rows 4 to 201 are scanned, which covers 198 campus lines. GetSites shows them from
         ' row 4, ordered by campus name.
-        For nSiteId = 4 To 201
+        For nRow = 4 To 201
             'check that data entry lines up
-            gridSites.Row = nSiteId
+            gridSites.Row = nRow
             gridSites.Col = 2
             vEmisNumber1 = gridSites.Value.ToString
             gridSites.Col = 3
@@ -69,7 +69,7 @@ Public Class frmSiteMenu
             'check if a row has data entered in one cell but not in all
             If (vEmisNumber1 = "" And (vcampusName1 <> "" Or vProvince1 <> "")) Or vEmisNumber1 <> "" And (vcampusName1 = "" Or vProvince1 = "") Then
                 'we have discovered a row with less data than others
-                BuildWarning(vEmisNumber1, vcampusName1, vProvince1, nSiteId)
+                BuildWarning(vEmisNumber1, vcampusName1, vProvince1, nRow)
                 ' The save stops at the first incomplete row. Rows above it have already been
                 ' written, and GetSites is skipped so the user's unsaved entries stay on screen and
                 ' the Save button stays yellow.
