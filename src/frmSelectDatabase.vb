@@ -25,7 +25,7 @@ Public Class frmSelectDatabase
 
         Dim s As String = ""
         For Each dra In diar1
-            s = dra.Name.ToString
+            s = dra.Name
             'show only databases 
             If s.EndsWith(".mdb") Then '.mdb only 
                 'strip .mdb extension

@@ -20,13 +20,10 @@ Module modGeneral
     Private ErrorFile As String = Logpath & "\Error.txt"
     Sub LogError(ByVal ex As Exception, Optional ByVal command As String = "")
         If CreateErrorFolder() = True Then
-            Dim res As Boolean = CreateErrorFile()
-
-            If res = True Then
+            If CreateErrorFile() Then
                 File.AppendAllText(ErrorFile, DateTime.Now & vbCrLf)
-                res = command <> ""
-                If res Then File.AppendAllText(ErrorFile, "Error Executing: """ & command & """" & vbCrLf)
-                File.AppendAllText(ErrorFile, "Reason: " & ex.Message.ToString() & vbCrLf)
+                If command <> "" Then File.AppendAllText(ErrorFile, "Error Executing: """ & command & """" & vbCrLf)
+                File.AppendAllText(ErrorFile, "Reason: " & ex.Message & vbCrLf)
                 File.AppendAllText(ErrorFile, vbCrLf)
             End If
         End If
@@ -34,12 +31,9 @@ Module modGeneral
 
     Sub LogError(ByVal msg As String, Optional ByVal command As String = "")
         If CreateErrorFolder() = True Then
-            Dim res As Boolean = CreateErrorFile()
-
-            If res = True Then
+            If CreateErrorFile() Then
                 File.AppendAllText(ErrorFile, DateTime.Now & vbCrLf)
-                res = command <> ""
-                If res Then File.AppendAllText(ErrorFile, "Error Executing: " & command & vbCrLf)
+                If command <> "" Then File.AppendAllText(ErrorFile, "Error Executing: " & command & vbCrLf)
                 File.AppendAllText(ErrorFile, "Reason: " & msg & vbCrLf)
                 File.AppendAllText(ErrorFile, vbCrLf)
             End If
