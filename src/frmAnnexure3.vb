@@ -79,8 +79,8 @@ Public Class frmAnnexure3
         grid.ClearRange(5, 4, 5, 33, True)
         Dim dt As DataTable = ExecuteResultQuery("Select * from tbl_AnnexureA where CollegeEmisNumber = " & gCollegeEMIS & " and CampusEmisnumber = " & gCampusEMIS & " and SurveyYear = " & gYear & " and CountryCD > 120  and CountryCD < 181")
         For Each row As DataRow In dt.Rows
-            Dim strCountryCodePCD As Integer = row("CountryCD").ToString
-            If strCountryCodePCD >= 121 And strCountryCodePCD <= 150 Then
+            Dim countryCD As Integer = row("CountryCD").ToString
+            If countryCD >= 121 And countryCD <= 150 Then
                 ' Inverse of the save mapping: code 121 goes back to grid row 4.
                 Dim lngCtryRowPRG = CInt(row("CountryCD").ToString()) - 117
                 If row("Quantity") = "0" Then
@@ -88,7 +88,7 @@ Public Class frmAnnexure3
                 Else
                     grid.SetText(2, lngCtryRowPRG, row("Quantity").ToString)
                 End If
-            ElseIf strCountryCodePCD >= 151 And strCountryCodePCD <= 180 Then
+            ElseIf countryCD >= 151 And countryCD <= 180 Then
                 Dim lngCtryRowPRD = CInt(row("CountryCD").ToString()) - 147
                 If row("Quantity") = "0" Then
                     ''Leave blank cell

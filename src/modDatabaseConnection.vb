@@ -11,7 +11,7 @@ Module modDatabaseConnection
     ''' Opens the connection to the database
     ''' </summary>
     Public Sub OpenCon()
-        cn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & CurrentDatabase & ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+        cn.ConnectionString = conStr()
 
         'Open connection
         Try
