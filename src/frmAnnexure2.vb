@@ -134,7 +134,7 @@ Public Class frmAnnexure2
         Next
     End Sub
 
-    Private Sub frmAnnexure_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmAnnexure2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.AcceptButton = cmdNext
         GetAnnexure()
     End Sub

@@ -99,7 +99,7 @@ Public Class frmAnnexure3
         Next
     End Sub
 
-    Private Sub frmAnnexure_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAnnexure3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         GetAnnexure()
     End Sub
 

@@ -94,7 +94,7 @@ Public Class frmAnnexure4
 
     End Sub
 
-    Private Sub frmAnnexure_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAnnexure4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         GetAnnexure()
     End Sub
 

@@ -23,7 +23,7 @@ Public Class frmQualifications2
         Me.Close()
     End Sub
 
-    Private Sub frmQualifications1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmQualifications2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Text = "Lecturer Qualifications ID Number: " + gEducatorID
         Me.Cursor = Cursors.WaitCursor
         GetLecturerQualifications()

@@ -110,7 +110,7 @@ nexttbl:
         End While
     End Sub
 
-    Private Sub frmLearnerInformation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmStudentInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "Student Registration TVET College: " & gCampusName
         Me.Cursor = Cursors.WaitCursor
         grid.ClearRange(3, 4, 12, 15, True)
